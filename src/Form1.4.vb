@@ -1,0 +1,342 @@
+Imports System.Text.RegularExpressions
+Imports HtmlAgilityPack
+Imports System.Data.SQLite
+
+Partial Public Class Form1
+    Inherits System.Windows.Forms.Form
+
+#Region "生成列表"
+    Private Sub MakeDomain_Click(sender As Object, e As EventArgs) Handles MakeDomain.Click
+        Dim m As Match, mc As MatchCollection
+        Dim shu() As String = New String() {"0", "1", "2", "3", "4", "5", "6", "7", "8", "9"}
+        Dim zimu() As String = New String() {"a", "b", "c", "d", "e", "f", "g", "h", "i", "j", "k", "l", "m", "n", "o", "p", "q", "r", "s", "t", "u", "v", "w", "x", "y", "z"}
+        Dim shengmu() As String = New String() {"b", "p", "m", "f", "d", "t", "n", "l", "g", "k", "h", "j", "q", "x", "zh", "ch", "sh", "r", "z", "c", "s", "y", "w"}
+        Dim yunmu() As String = New String() {"a", "o", "e", "i", "u", "v", "ai", "ei", "ui", "ao", "ou", "iu", "ie", "ve", "er", "an", "en", "in", "un", "vn", "ang", "eng", "ing", "ong"}
+        Dim pingyin2() As String = New String() {"ai|an|ao|ba|bi|bo|bu|ca|ce|ci|cu|da|de|di|du|en|er|fa|fo|fu|ga|ge|gu|ha|he|hu|ji|ju|ka|ke|ku|la|le|li|lu|ma|me|mi|mo|mu|na|ne|ni|nu|ou|pa|pi|po|pu|qi|qu|re|ri|ru|sa|se|si|su|ta|te|ti|tu|wa|wo|wu|xi|xu|ya|ye|yi|yu|za|ze|zi|zu", "ang|bai|ban|bao|bei|ben|bie|bin|cai|can|cao|cen|cha|che|chi|chu|cou|cui|cun|cuo|dai|dan|dao|dei|die|diu|dou|dui|dun|duo|fan|fei|fen|fou|gai|gan|gao|gei|gen|gou|gua|gui|gun|guo|hai|han|hao|hei|hen|hou|hua|hui|hun|huo|jia|jie|jin|jiu|jue|jun|kai|kan|kao|ken|kou|kua|kui|kun|kuo|lai|lan|lao|lei|lia|lie|lin|liu|lou|lun|luo|mai|man|mao|mei|men|mie|min|miu|mou|nai|nan|nao|nei|nen|nie|nin|niu|nun|nuo|pai|pan|pao|pei|pen|pie|pin|pou|qia|qie|qin|qiu|que|qun|ran|rao|ren|rou|rui|run|ruo|sai|san|sao|sen|sha|she|shi|shu|sou|sui|sun|suo|tai|tan|tao|tie|tou|tui|tun|tuo|wai|wan|wei|wen|xia|xie|xin|xiu|xue|xun|yai|yan|yao|yin|you|yue|yun|zai|zan|zao|zei|zen|zha|zhe|zhi|zhu|zou|zui|zun|zuo", "bang|beng|bian|biao|bing|cang|ceng|chai|chan|chao|chen|chou|chui|chun|chuo|cong|cuan|dang|deng|dian|diao|ding|dong|duan|fang|feng|gang|geng|gong|guai|guan|hang|heng|hong|huai|huan|jian|jiao|jing|juan|kang|keng|kong|kuai|kuan|lang|leng|lian|liao|ling|long|luan|mang|meng|mian|miao|ming|nang|neng|nian|niao|ning|nong|nuan|pang|peng|pian|piao|ping|qian|qiao|qing|quan|rang|reng|rong|ruan|sang|seng|shai|shan|shao|shei|shen|shou|shua|shui|shun|shuo|song|suan|tang|teng|tian|tiao|ting|tong|tuan|wang|weng|xian|xiao|xing|xuan|yang|ying|yong|yuan|zang|zeng|zhai|zhan|zhao|zhei|zhen|zhou|zhua|zhui|zhun|zhuo|zong|zuan", "chang|cheng|chong|chuai|chuan|guang|huang|jiang|jiong|liang|kuang|niang|qiang|qiong|shang|sheng|shuai|shuan|xiang|xiong|zhang|zheng|zhong|zhuai|zhuan", "chuang|shuang|zhuang"}
+        Dim suffixCheck = New List(Of String())
+        ' One or more bracketed groups are accepted. Each is a built-in set name or a list of
+        ' letters, digits and commas, and spaces are allowed only at the ends. Empty brackets
+        ' fail.
+        Dim isMatch = Regex.IsMatch(MakeString.Text, "^\s*(?:\[(?:字母|声母|韵母|数字|拼音2|拼音3|拼音4|拼音5|拼音6|拼音全|[a-zA-Z\d\,]+)\])+\s*$")
+        If Not isMatch Then
+            If MakeString.Text.ToString.Trim = "" Then
+                MsgBox("规则不能为空")
+            Else
+                MsgBox("规则格式不正确")
+            End If
+            Exit Sub
+        End If
+        mc = Regex.Matches(MakeString.Text.ToString.Trim, "\[(.+?)\]")
+        For Each m In mc
+            ' Spaces and commas are trimmed at the ends, and any run of two or more becomes one
+            ' comma: ",a,,b," becomes "a,b".
+            Dim ghost = Regex.Replace(m.Groups(1).ToString(), "^[\s,]+|[\s,]+$", "")
+            ghost = Regex.Replace(ghost, "[\s,]{2,}", ",")
+            Select Case ghost
+                Case "数字"
+                    suffixCheck.Add(shu)
+                Case "字母"
+                    suffixCheck.Add(zimu)
+                Case "声母"
+                    suffixCheck.Add(shengmu)
+                Case "韵母"
+                    suffixCheck.Add(yunmu)
+                Case "拼音2"
+                    suffixCheck.Add(pingyin2(0).Split("|"c))
+                Case "拼音3"
+                    suffixCheck.Add(pingyin2(1).Split("|"c))
+                Case "拼音4"
+                    suffixCheck.Add(pingyin2(2).Split("|"c))
+                Case "拼音5"
+                    suffixCheck.Add(pingyin2(3).Split("|"c))
+                Case "拼音6"
+                    suffixCheck.Add(pingyin2(4).Split("|"c))
+                Case "拼音全"
+                    suffixCheck.Add(Join(pingyin2, "|").Split("|"c))
+                Case Else
+                    suffixCheck.Add(ghost.Split(New Char() {","c}))
+            End Select
+        Next
+        Dim m_TLD = New List(Of String)
+        For Each cb As CheckBox In MakeDomainTLD
+            If cb.Checked Then m_TLD.Add(cb.Text)
+        Next
+        ' The checked suffixes are appended last, after every pattern group.
+        suffixCheck.Add(m_TLD.ToArray())
+        ' Val reads a leading number and gives 0 for empty or non-numeric text, so nothing is
+        ' generated then. CInt rounds fractions, so "2.5" gives 2.
+        If Val(MakeCount.Text) > 0 Then
+            Dim DomainArray = Func.combineList(suffixCheck, 0, CInt(Val(MakeCount.Text)))
+            SubItemsCount = ListView1.Columns.Count
+            ' VB arrays are declared by upper bound, so this holds Columns.Count + 1 strings.
+            Dim SubItemsArray(SubItemsCount) As String '查询项目的数量数组
+            For i As Integer = 0 To UBound(SubItemsArray)
+                SubItemsArray(i) = ""
+            Next
+            ' The same array is reused for every row; only slots 0 and 1 change, and the rest stay
+            ' empty.
+            For Each str As String In DomainArray
+                SubItemsArray(0) = str
+                ' This is the position of the first dot, which equals the length of the first
+                ' label: "abc.com" gives "3", and a name without a dot gives "-1".
+                SubItemsArray(1) = CStr(str.IndexOf("."))
+                ' ListViewItemCollection.Add takes key, text and image index, so the domain
+                ' becomes the item key and the visible item text is the row number before this
+                ' add, starting at 0.
+                ListView1.Items.Add(str, ListView1.Items.Count.ToString, 0).SubItems.AddRange(SubItemsArray) '初始化列表
+            Next
+            ToolStripStatusLabel2.Text = "生成完毕! 共生成了" & DomainArray.Count.ToString & "个域名."
+        End If
+    End Sub
+
+#End Region
+
+#Region "控件"
+    Private Sub PinYinCheck_CheckedChanged(sender As Object, e As EventArgs)
+        If sender.Checked Then
+            ' Checking pinyin clears the first three entries of DomainString, so that list must
+            ' hold at least three boxes.
+            DomainString(0).Checked = False
+            DomainString(1).Checked = False
+            DomainString(2).Checked = False
+        End If
+    End Sub
+    Private Sub QueryCheckBox_CheckedChanged(sender As Object, e As EventArgs)
+        Dim ghost = CType(sender, CheckBox)
+        ' The box Name is the node id, and every toggle writes the new state and saves the file at
+        ' once.
+        Func.QueryXML.GetNode(ghost.Name).SetAttributeValue("checked", CStr(IIf(ghost.Checked, "1", "0")))
+        Func.QueryXML.Save()
+    End Sub
+    Private Sub Suffix_CheckedChanged(sender As Object, e As EventArgs)
+        Dim ghost = CType(sender, CheckBox)
+        Func.ConfigXML.GetNode(ghost.Name).SetAttributeValue("checked", CStr(IIf(ghost.Checked, "1", "0")))
+        Func.ConfigXML.Save()
+    End Sub
+    Private Sub MakeSuffix_CheckedChanged(sender As Object, e As EventArgs)
+        Dim ghost = CType(sender, CheckBox)
+        Func.ConfigXML.GetNode(ghost.Name).SetAttributeValue("makechecked", CStr(IIf(ghost.Checked, "1", "0")))
+        Func.ConfigXML.Save()
+    End Sub
+#End Region
+
+    Sub LoadSuffix()
+        Dim mLeft = 32
+        Dim Line = 0
+        Dim Item = 0
+        ' Old boxes are removed from the pages before the lists are cleared, so reloading leaves
+        ' no stray controls.
+        For Each ghost As CheckBox In DomainTLD
+            TabPage1.Controls.Remove(ghost)
+        Next
+        DomainTLD.Clear()
+        For Each ghost As CheckBox In MakeDomainTLD
+            TabPage3.Controls.Remove(ghost)
+        Next
+        MakeDomainTLD.Clear()
+
+        Dim nodes = Func.ConfigXML.RulesXML.DocumentNode.SelectNodes("/config/domain[@show='1']")
+        If nodes IsNot Nothing Then
+            For Each Config As HtmlNode In nodes
+                Dim createThis = New CheckBox
+                createThis.Left = mLeft
+                createThis.Text = Config.GetAttributeValue("suffix", "")
+                ' A missing or non-numeric checked attribute reads as 0, which leaves the box
+                ' unchecked.
+                createThis.Checked = (Config.GetAttributeValue("checked", 0) = 1)
+                createThis.Name = Config.GetAttributeValue("id", "")
+                createThis.Tag = "Suffix"
+                createThis.AutoSize = True
+                createThis.Top = 47 + Line * 20
+                AddHandler createThis.CheckedChanged, AddressOf Suffix_CheckedChanged
+
+                ' Width is estimated at 10 px per character plus a 10 px gap: ".com" moves the
+                ' next box 50 px right.
+                mLeft += createThis.Text.Length * 10 + 10
+                TabPage1.Controls.Add(createThis)
+                createThis.BringToFront()
+                DomainTLD.Add(createThis)
+                ' This wraps when another box of the same text length would pass the page width.
+                ' The check runs after the current box is placed.
+                If (mLeft + createThis.Text.Length * 10) > TabPage1.Width Then
+                    Line += 1
+                    mLeft = 32
+                End If
+            Next
+        End If
+
+        ' Line is not reset here, so the second set of boxes starts below the rows already used by
+        ' the first set.
+        mLeft = 62
+        MakeDomainTLD.Clear()
+        nodes = Func.ConfigXML.RulesXML.DocumentNode.SelectNodes("/config/domain[@show='1']")
+        If nodes IsNot Nothing Then
+            For Each Config As HtmlNode In nodes
+                Dim createThis = New CheckBox
+                createThis.Left = mLeft
+                createThis.Text = Config.GetAttributeValue("suffix", "")
+                ' The same domain node backs both tabs. makechecked keeps this tab's selection
+                ' separate from the checked flag used on TabPage1.
+                createThis.Checked = (Config.GetAttributeValue("makechecked", 0) = 1)
+                createThis.Name = Config.GetAttributeValue("id", "")
+                createThis.Tag = "MakeSuffix"
+                createThis.AutoSize = True
+                createThis.Top = 49 + Line * 20
+                AddHandler createThis.CheckedChanged, AddressOf MakeSuffix_CheckedChanged
+                mLeft += createThis.Text.Length * 10 + 10
+                TabPage3.Controls.Add(createThis)
+                createThis.BringToFront()
+                MakeDomainTLD.Add(createThis)
+                If (mLeft + createThis.Text.Length * 10) > TabPage1.Width Then
+                    Line += 1
+                    mLeft = 62
+                End If
+            Next
+        End If
+
+    End Sub
+    Function tabbleIsExist(ByVal tableName As String) As Boolean
+
+        Dim Result As Boolean = False
+        ' An empty name returns False without touching the database.
+        If tableName = "" Then Return False
+        Dim command As SQLiteCommand = New SQLiteCommand
+        command.Connection = Func.conn
+        command.CommandText = "SELECT COUNT(*) FROM sqlite_master where type='table' and name=@name"
+        command.Parameters.AddWithValue("@name", tableName)
+        Dim dr As SQLiteDataReader = command.ExecuteReader()
+        dr.Read()
+        ' True only for a count of exactly 1.
+        Return (dr(0) = 1)
+    End Function
+    Sub SQLExecute(ByVal SQL As String)
+        Dim command As SQLiteCommand = New SQLiteCommand
+        command.Connection = Func.conn
+        command.CommandText = SQL
+        Dim numb As Integer = command.ExecuteNonQuery()
+        command.Dispose()
+    End Sub
+    Sub ReCreateDataTable()
+        Try
+            Dim command As SQLiteCommand = New SQLiteCommand
+            command.Connection = Func.conn
+            command.CommandText = "select name from sqlite_master where type='table';"
+            Dim dr As SQLiteDataReader = command.ExecuteReader()
+            Dim TableNames = New List(Of String)
+            While dr.Read()
+                ' sqlite_sequence holds SQLite's AUTOINCREMENT counters and cannot be dropped, so
+                ' it is skipped.
+                If dr("name").ToString <> "sqlite_sequence" Then TableNames.Add(dr("name").ToString)
+            End While
+            ' Every name is read before the first drop, so the schema does not change while
+            ' sqlite_master is being listed.
+            For Each nTable In TableNames
+                SQLExecute("drop table [" & nTable & "];")
+            Next
+            command.Dispose()
+            command = Nothing
+            SQLExecute("VACUUM;") '清理无用数据
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "清理缓存数据发生异常")
+        End Try
+        ' This runs outside the Try, so cache tables are rebuilt from the query config even when
+        ' clearing failed.
+        CreateDataTable()
+    End Sub
+    Sub CreateDataTable()
+        ' One failing node ends the loop, so later sources get no table until the next call.
+        Try
+            Dim TableCount As Integer
+            Dim Nodes = Func.QueryXML.RulesXML.DocumentNode.SelectNodes("/query/*[@cache]")
+            If Nodes IsNot Nothing Then
+
+                Dim command As SQLiteCommand = New SQLiteCommand
+                command.Connection = Func.conn
+                Dim tableName As String
+                For Each ghost As HtmlNode In Nodes
+                    tableName = "" & ghost.GetAttributeValue("cache", "") & ""
+                    ' And evaluates both sides, so the existence query still runs for an empty
+                    ' cache name, asking about "YM_".
+                    If tableName <> "" And Not tabbleIsExist("YM_" & tableName) Then
+                        ' Both statements run in one command. The unique index on domain makes a
+                        ' second insert of the same domain into this table fail.
+                        command.CommandText = "CREATE TABLE ""YM_" & tableName & """ (""id""  INTEGER PRIMARY KEY AUTOINCREMENT NOT NULL,""domain""  TEXT(255) NOT NULL,""date""  datetime(24) DEFAULT (datetime('now', 'localtime')) );" &
+                        "CREATE UNIQUE INDEX ""main"".""YM_" & tableName & "_domain"" ON ""YM_" & tableName & """ (""domain"" ASC);"
+                        TableCount = command.ExecuteNonQuery()
+                        ' Columns are added only when the create call reported 0.
+                        If TableCount = 0 Then
+                            If ghost.HasChildNodes Then
+
+                                For Each Config As HtmlNode In ghost.SelectNodes("info")
+                                    ' Each info child becomes one TEXT column named YM_ plus its
+                                    ' name: cache "a" with info "b" gives table YM_a with column
+                                    ' YM_b.
+                                    command.CommandText = "alter table YM_" & tableName & " add " &
+                                                            "YM_" &
+                                                            Config.GetAttributeValue("name", "") &
+                                                            " TEXT(255)"
+                                    TableCount = command.ExecuteNonQuery()
+                                Next
+                            Else
+                                ' A node without children gets a single column from its own name
+                                ' attribute.
+                                command.CommandText = "alter table YM_" & tableName & " add " &
+                                                       "YM_" &
+                                                       ghost.GetAttributeValue("name", "") &
+                                                       " TEXT(255)"
+                                TableCount = command.ExecuteNonQuery()
+                            End If
+                        End If
+                    End If
+                Next
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "缓存数据表创建出错")
+        End Try
+
+    End Sub
+    Sub CreateQueryCheckBox()
+        ' Any exception ends the loop silently, so later sources get no box.
+        Try
+            For Each Config As CheckBox In QueryCheckBoxList
+                Me.TabPage2.Controls.Remove(Config)
+            Next
+            QueryCheckBoxList.Clear()
+            Dim col = 0
+            Dim row = 0
+            Dim colCount = 8
+            Dim CheckX = 5
+            For Each Config As HtmlNode In Func.QueryXML.GroupsEx()
+                Dim tableName = Config.GetAttributeValue("id", "")
+                Dim CheckBox = New CheckBox
+                CheckBox.Text = Config.GetAttributeValue("name", "")
+                CheckBox.Name = Config.GetAttributeValue("id", "")
+                CheckBox.Width = Config.GetAttributeValue("width", 80)
+                CheckBox.Height = 16
+                CheckBox.Left = CheckX + 10
+                CheckBox.Top = 10 + row * 20
+                ' Only an exact "1" checks the box.
+                CheckBox.Checked = Config.GetAttributeValue("checked", "") = "1"
+
+                ' The next box starts 10 px after this one ends: Left 15 with width 80 puts the
+                ' next at 105.
+                CheckX = CheckBox.Left + CheckBox.Width
+                If "" & Config.GetAttributeValue("tip", "") & "" <> "" Then ToolTip1.SetToolTip(CheckBox, "" & Config.GetAttributeValue("tip", "") & "")
+
+                AddHandler CheckBox.CheckedChanged, AddressOf QueryCheckBox_CheckedChanged
+                Me.TabPage2.Controls.Add(CheckBox)
+                CheckBox.Show()
+                QueryCheckBoxList.Add(CheckBox)
+                col += 1
+                ' Eight boxes fit per row, with rows 20 px apart.
+                If col = colCount Then
+                    col = 0
+                    row += 1
+                    CheckX = 5
+                End If
+            Next
+
+        Catch ex As Exception
+        End Try
+    End Sub
+End Class
