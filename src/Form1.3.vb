@@ -216,7 +216,7 @@ Partial Public Class Form1
                 For suman As Integer = 1 To ThreadCount
                     Dim t As Thread
 
-                    t = New Thread(AddressOf QuerySEO_Thread)
+                    t = New Thread(AddressOf DomainSEOCha)
                     '设置为后台线程
                     t.IsBackground = True
                     '开始执行新线程

@@ -72,7 +72,7 @@ Partial Public Class Form1
         If Not e.KeyChar = Microsoft.VisualBasic.ChrW(8) And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
     End Sub
 
-    Private Sub ThreadCount_SEO_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ThreadCount_SEO_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ThreadCount_SEO.KeyPress
         If Not e.KeyChar = Microsoft.VisualBasic.ChrW(8) And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
     End Sub
 
