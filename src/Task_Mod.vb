@@ -113,9 +113,9 @@ Module Task_Mod
         End If
         Dim arr As String()
         Dim domain As String
-        ' Without a {domain} slot in url or post, the whole domains text is sent as one request.
-        ' Otherwise it is split per line.
-        If Not postdata.Contains("{domain}") And Not posturl.Contains("{domain}") Then
+        ' Without a {domain} slot in post or a {0} slot in url, the whole domains text is sent as
+        ' one request. Otherwise it is split per line.
+        If Not postdata.Contains("{domain}") And Not posturl.Contains("{0}") Then
             ReDim arr(0)
             arr.SetValue(imgpath, 0)
         Else

@@ -1,0 +1,88 @@
+Imports System.Reflection
+Imports System.Threading
+
+''' <summary>
+''' 测试夹具：在测试自己的目录里写下 query.xml 与 config.xml，启动 stubs 的替身服务器，
+''' 再在一个界面线程上像程序一样启动主窗体。
+''' </summary>
+Public Module App
+    Public Form As 域名查询.Form1
+    Public Dir As String
+
+    Sub New()
+        Dir = Path.Combine(Path.GetTempPath(), "ymtest-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Dir)
+        File.WriteAllText(Path.Combine(Dir, "config.xml"),
+            "<config><app querythread=""3"" makecount=""5""></app>" &
+            "<domain suffix="".com"" server=""localhost"" notfound=""No match for"" show=""1"" checked=""1"" makechecked=""1""></domain>" &
+            "<domain suffix="".cn"" server=""localhost"" notfound=""No matching record"" show=""1"" checked=""0"" makechecked=""1""></domain>" &
+            "<domain suffix="".org"" server=""localhost"" notfound=""NOT FOUND"" show=""0"" checked=""0"" makechecked=""0""></domain></config>")
+        File.WriteAllText(Path.Combine(Dir, "query.xml"),
+            "<query><sys name=""域名查询"" show=""1"" checked=""1"" cache=""whois"" cachetime=""1440"" retrycount=""1"">" &
+            "<info name=""注册状态"" show=""1"" pattern=""^(?:(未注册)|[\s\S]*?(Domain Name):)"" value=""$1$2"" error=""未注册|Domain Name:"" find=""Domain Name"" replace=""已注册"" default=""未知""></info>" &
+            "<info name=""注册日期"" show=""1"" pattern=""^[\s\S]*?Creation Date:\s*([\d\-]+T[\d:]+)"" value=""$1"" error=""未注册|Domain Name:"" format=""yyyy/MM/dd""></info></sys>" &
+            "<seo name=""收录"" show=""1"" checked=""1"" url=""http://localhost/s?wd=site%3A{0}"" encode=""utf-8"" timeout=""5000"" cache=""seo"" cachetime=""1440"" pattern=""找到相关结果数约([\d,]+)个"" value=""$1"" error=""找到相关结果数|没有找到"" find="","" replace="""" default=""0""></seo></query>")
+        Environment.CurrentDirectory = Dir
+        stubs.Servers.Start()
+        Dim ready As New ManualResetEvent(False)
+        Dim main As 域名查询.Form1 = Nothing
+        Dim t As New Thread(Sub()
+                                main = 域名查询.My.MyProject.Forms.Form1
+                                AddHandler main.Shown, Sub() ready.Set()
+                                Application.Run(main)
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.IsBackground = True
+        t.Start()
+        ready.WaitOne()
+        Form = main
+    End Sub
+
+    ''' <summary>在界面线程上执行并等它完成</summary>
+    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Return Form.Invoke(f)
+    End Function
+
+    Public Sub Ui(ByVal a As Action)
+        Form.Invoke(a)
+    End Sub
+
+    ''' <summary>不等待地点击（处理程序会弹出模态框时用）</summary>
+    Public Sub Click(ByVal item As ToolStripItem)
+        Form.BeginInvoke(New Action(Sub() item.PerformClick()))
+    End Sub
+
+    ''' <summary>等到 cond 成立，最多 seconds 秒</summary>
+    Public Function WaitFor(ByVal cond As Func(Of Boolean), Optional ByVal seconds As Integer = 20) As Boolean
+        Dim until As DateTime = DateTime.Now.AddSeconds(seconds)
+        While DateTime.Now < until
+            If Ui(cond) Then Return True
+            Thread.Sleep(100)
+        End While
+        Return False
+    End Function
+
+    ''' <summary>等一个类型名为 typeName 的窗口打开并返回它</summary>
+    Public Function OpenForm(ByVal typeName As String) As Form
+        Dim found As Form = Nothing
+        WaitFor(Function()
+                    found = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = typeName And f.Visible)
+                    Return found IsNot Nothing
+                End Function)
+        Return found
+    End Function
+
+    ''' <summary>等消息框弹出，按下文字为 button 的按钮，返回消息文字</summary>
+    Public Function Answer(ByVal button As String) As String
+        Dim box As Form = OpenForm("MessageBoxForm")
+        If box Is Nothing Then Return Nothing
+        Dim text As String = box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+        Ui(Sub() box.Controls.OfType(Of Button).First(Function(b) b.Text = button).PerformClick())
+        Return text
+    End Function
+
+    ''' <summary>列表的一列文字</summary>
+    Public Function Column(ByVal index As Integer) As String()
+        Return Ui(Function() Form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(index).Text).ToArray())
+    End Function
+End Module
