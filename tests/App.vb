@@ -48,7 +48,7 @@ Public Module App
     End Sub
 
     ''' <summary>不等待地点击（处理程序会弹出模态框时用）</summary>
-    Public Sub Click(ByVal item As ToolStripItem)
+    Public Sub Click(ByVal item As Object)
         Form.BeginInvoke(New Action(Sub() item.PerformClick()))
     End Sub
 
@@ -65,8 +65,12 @@ Public Module App
     ''' <summary>等一个类型名为 typeName 的窗口打开并返回它</summary>
     Public Function OpenForm(ByVal typeName As String) As Form
         Dim found As Form = Nothing
+        ' Mono 的消息框不在 Application.OpenForms 里，所以查它自己的窗口表
+        Dim hwnd As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Dim windows As Hashtable = hwnd.GetField("windows", BindingFlags.Static Or BindingFlags.NonPublic).GetValue(Nothing)
         WaitFor(Function()
-                    found = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType().Name = typeName And f.Visible)
+                    found = windows.Values.Cast(Of Object).Select(Function(h) Control.FromHandle(hwnd.GetProperty("Handle").GetValue(h))) _
+                        .OfType(Of Form).FirstOrDefault(Function(f) f.GetType().Name = typeName And f.Visible)
                     Return found IsNot Nothing
                 End Function)
         Return found
@@ -84,5 +88,37 @@ Public Module App
     ''' <summary>列表的一列文字</summary>
     Public Function Column(ByVal index As Integer) As String()
         Return Ui(Function() Form.ListView1.Items.Cast(Of ListViewItem).Select(Function(i) i.SubItems(index).Text).ToArray())
+    End Function
+
+    ''' <summary>在打开的文件对话框里填入文件名并确定</summary>
+    Public Sub PickFile(ByVal file As String)
+        Dim dlg As Form = OpenForm("DialogForm")
+        Dim owner As Object = dlg.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
+        Dim combo As ComboBox = GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner)
+        Ui(Sub()
+               combo.Text = file
+               dlg.Controls.OfType(Of Button).First(Function(b) b.Text = "Open" Or b.Text = "Save").PerformClick()
+           End Sub)
+    End Sub
+
+    ''' <summary>清空列表，过滤条件回到启动时的样子</summary>
+    Public Sub Reset()
+        Ui(Sub()
+               Form.ListView1.Items.Clear()
+               Form.TabControl1.SelectedTab = Form.TabPage1
+               Form.DomainIsRegExp.Checked = False
+               Form.DomainAny.Checked = False
+               Form.DomainMin.Text = "1"
+               Form.DomainMax.Text = "6"
+               Form.PinYinMin.SelectedIndex = 1
+               For Each box As CheckBox In Form.TabPage1.Controls.OfType(Of CheckBox)
+                   If box.Text = "字母" Or box.Text = "数字" Or box.Text = "中划线" Then box.Checked = True
+                   If box.Text = "拼音域名" Then box.Checked = False
+               Next
+           End Sub)
+    End Sub
+
+    Public Function Box(ByVal page As TabPage, ByVal text As String) As CheckBox
+        Return page.Controls.OfType(Of CheckBox).First(Function(b) b.Text = text)
     End Function
 End Module

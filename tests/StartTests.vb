@@ -17,6 +17,6 @@ Public Class StartTests
         Dim makeSuffixes = Ui(Function() Form.TabPage3.Controls.OfType(Of CheckBox).Where(Function(c) c.Tag = "MakeSuffix").Select(Function(c) c.Text & c.Checked).ToArray())
         Assert.Equal({".cnTrue", ".comTrue"}, makeSuffixes.OrderBy(Function(s) s))
         Dim queries = Ui(Function() Form.TabPage2.Controls.OfType(Of CheckBox).Select(Function(c) c.Text).ToArray())
-        Assert.Equal({"域名查询", "收录"}, queries.OrderBy(Function(s) s.Length).ThenBy(Function(s) s))
+        Assert.Equal({"收录", "域名查询"}, queries.OrderBy(Function(s) s.Length).ThenBy(Function(s) s))
     End Sub
 End Class
