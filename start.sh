@@ -5,9 +5,7 @@ set -e
 cd "$(dirname "$0")"
 dotnet build src/part.vbproj -nologo -v q
 dotnet build stubs/stubs.vbproj -nologo -v q
-for host in down1.domaindata.example www.baidu.com whois.verisign-grs.com ccwhois.verisign-grs.com whois.cnnic.cn whois.pir.org whois.nic.info; do
-  grep -q " $host\$" /etc/hosts || echo "127.0.0.1 $host" >> /etc/hosts
-done
+while read -r line; do grep -qxF "$line" /etc/hosts || echo "$line" >> /etc/hosts; done < stubs/hosts
 mono stubs/bin/Debug/net48/stubs.exe "${LATEST:-3.0.0}" &
 trap 'kill $!' EXIT
 cd src/bin/Debug/net48

@@ -206,8 +206,11 @@ Partial Public Class Form1
         command.Parameters.AddWithValue("@name", tableName)
         Dim dr As SQLiteDataReader = command.ExecuteReader()
         dr.Read()
-        ' True only for a count of exactly 1.
-        Return (dr(0) = 1)
+        ' True only for a count of exactly 1. The reader is closed so that no statement on
+        ' sqlite_master stays open to lock a later drop.
+        Result = (dr(0) = 1)
+        dr.Close()
+        Return Result
     End Function
     Sub SQLExecute(ByVal SQL As String)
         Dim command As SQLiteCommand = New SQLiteCommand
@@ -228,8 +231,9 @@ Partial Public Class Form1
                 ' it is skipped.
                 If dr("name").ToString <> "sqlite_sequence" Then TableNames.Add(dr("name").ToString)
             End While
-            ' Every name is read before the first drop, so the schema does not change while
-            ' sqlite_master is being listed.
+            dr.Close()
+            ' Every name is read and the reader closed before the first drop, so the schema does
+            ' not change while sqlite_master is being listed.
             For Each nTable In TableNames
                 SQLExecute("drop table [" & nTable & "];")
             Next
@@ -263,29 +267,28 @@ Partial Public Class Form1
                         command.CommandText = "CREATE TABLE ""YM_" & tableName & """ (""id""  INTEGER PRIMARY KEY AUTOINCREMENT NOT NULL,""domain""  TEXT(255) NOT NULL,""date""  datetime(24) DEFAULT (datetime('now', 'localtime')) );" &
                         "CREATE UNIQUE INDEX ""main"".""YM_" & tableName & "_domain"" ON ""YM_" & tableName & """ (""domain"" ASC);"
                         TableCount = command.ExecuteNonQuery()
-                        ' Columns are added only when the create call reported 0.
-                        If TableCount = 0 Then
-                            If ghost.HasChildNodes Then
+                        ' For DDL, ExecuteNonQuery reports the row count of the last insert, so it is no
+                        ' test of success; a failing create throws instead.
+                        If ghost.HasChildNodes Then
 
-                                For Each Config As HtmlNode In ghost.SelectNodes("info")
-                                    ' Each info child becomes one TEXT column named YM_ plus its
-                                    ' name: cache "a" with info "b" gives table YM_a with column
-                                    ' YM_b.
-                                    command.CommandText = "alter table YM_" & tableName & " add " &
-                                                            "YM_" &
-                                                            Config.GetAttributeValue("name", "") &
-                                                            " TEXT(255)"
-                                    TableCount = command.ExecuteNonQuery()
-                                Next
-                            Else
-                                ' A node without children gets a single column from its own name
-                                ' attribute.
+                            For Each Config As HtmlNode In ghost.SelectNodes("info")
+                                ' Each info child becomes one TEXT column named YM_ plus its
+                                ' name: cache "a" with info "b" gives table YM_a with column
+                                ' YM_b.
                                 command.CommandText = "alter table YM_" & tableName & " add " &
-                                                       "YM_" &
-                                                       ghost.GetAttributeValue("name", "") &
-                                                       " TEXT(255)"
+                                                        "YM_" &
+                                                        Config.GetAttributeValue("name", "") &
+                                                        " TEXT(255)"
                                 TableCount = command.ExecuteNonQuery()
-                            End If
+                            Next
+                        Else
+                            ' A node without children gets a single column from its own name
+                            ' attribute.
+                            command.CommandText = "alter table YM_" & tableName & " add " &
+                                                   "YM_" &
+                                                   ghost.GetAttributeValue("name", "") &
+                                                   " TEXT(255)"
+                            TableCount = command.ExecuteNonQuery()
                         End If
                     End If
                 Next

@@ -14,13 +14,13 @@ Public Module App
         Directory.CreateDirectory(Dir)
         File.WriteAllText(Path.Combine(Dir, "config.xml"),
             "<config><app querythread=""3"" makecount=""5""></app>" &
-            "<domain suffix="".com"" server=""localhost"" notfound=""No match for"" show=""1"" checked=""1"" makechecked=""1""></domain>" &
-            "<domain suffix="".cn"" server=""localhost"" notfound=""No matching record"" show=""1"" checked=""0"" makechecked=""1""></domain>" &
-            "<domain suffix="".org"" server=""localhost"" notfound=""NOT FOUND"" show=""0"" checked=""0"" makechecked=""0""></domain></config>")
+            "<domain suffix="".com"" server=""whois.verisign-grs.com"" notfound=""No match for"" show=""1"" checked=""1"" makechecked=""1""></domain>" &
+            "<domain suffix="".cn"" server=""whois.cnnic.cn"" notfound=""No matching record"" show=""1"" checked=""0"" makechecked=""1""></domain>" &
+            "<domain suffix="".org"" server=""whois.pir.org"" notfound=""NOT FOUND"" show=""0"" checked=""0"" makechecked=""0""></domain></config>")
         File.WriteAllText(Path.Combine(Dir, "query.xml"),
             "<query><sys name=""域名查询"" show=""1"" checked=""1"" cache=""whois"" cachetime=""1440"" retrycount=""1"">" &
             "<info name=""注册状态"" show=""1"" pattern=""^(?:(未注册)|[\s\S]*?(Domain Name):)"" value=""$1$2"" error=""未注册|Domain Name:"" find=""Domain Name"" replace=""已注册"" default=""未知""></info>" &
-            "<info name=""注册日期"" show=""1"" pattern=""^[\s\S]*?Creation Date:\s*([\d\-]+T[\d:]+)"" value=""$1"" error=""未注册|Domain Name:"" format=""yyyy/MM/dd""></info></sys>" &
+            "<info name=""注册日期"" show=""1"" pattern=""^[\s\S]*?Creation Date:\s*([\d\-]+T[\d:]+)"" value=""$1"" error=""未注册|Domain Name:"" format=""yyyy年MM月dd日""></info></sys>" &
             "<seo name=""收录"" show=""1"" checked=""1"" url=""http://localhost/s?wd=site%3A{0}"" encode=""utf-8"" timeout=""5000"" cache=""seo"" cachetime=""1440"" pattern=""找到相关结果数约([\d,]+)个"" value=""$1"" error=""找到相关结果数|没有找到"" find="","" replace="""" default=""0""></seo></query>")
         Environment.CurrentDirectory = Dir
         stubs.Servers.Start()
@@ -36,6 +36,8 @@ Public Module App
         t.Start()
         ready.WaitOne()
         Form = main
+        ' 测试结束时在界面线程上关掉窗体，免得终结器在别的线程上释放控件
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() main.Invoke(New Action(AddressOf Application.Exit))
     End Sub
 
     ''' <summary>在界面线程上执行并等它完成</summary>
