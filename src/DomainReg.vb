@@ -103,6 +103,8 @@ Public Class DomainReg
         Else
             ' The node is built in a separate document and then appended under /config.
             myTask = (New HtmlAgilityPack.HtmlDocument).CreateElement("task")
+            ' The scheduler runs only tasks of type register.
+            myTask.SetAttributeValue("type", "register")
             myTask.SetAttributeValue("name", TextTaskName.Text)
             myTask.SetAttributeValue("domains", TextDomain.Text)
             myTask.SetAttributeValue("user", TextUser.Text)

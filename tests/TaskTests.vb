@@ -132,12 +132,20 @@ Public Class TaskTests
         Assert.Equal("界面任务", Ui(Function() reg.TextTaskName.Text))
         Click(reg.Button2)
         Assert.Equal("<return>success: " & free & " registered</return>", Answer("OK"))
+        Ui(Sub() reg.Close())
+        WaitFor(Function() Not reg.Visible)
         Ui(Sub() reg.Dispose())
 
         ' 开启，再删除
         Ui(Sub() list.开启任务ToolStripMenuItem.PerformClick())
         row = Ui(Function() list.TaskList.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "界面任务"))
         Assert.NotEqual("已经暂停", Ui(Function() row.SubItems(4).Text))
+        ' 开启后计划线程执行它一次
+        Dim id As String = Ui(Function() row.Name)
+        Assert.True(WaitFor(Function() Func.ConfigXML.Task(id).GetAttributeValue("result", "") = "failed: " & free & " is taken"))
+        Ui(Sub() list.刷新ToolStripMenuItem.PerformClick())
+        row = Ui(Function() list.TaskList.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "界面任务"))
+        Assert.Equal("任务完成", Ui(Function() row.SubItems(4).Text))
         Ui(Sub() row.Selected = True)
         Click(list.删除任务ToolStripMenuItem)
         Assert.Equal("确定删除计划任务 [界面任务] ？", Answer("Yes"))
