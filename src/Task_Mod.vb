@@ -119,9 +119,9 @@ Module Task_Mod
             ReDim arr(0)
             arr.SetValue(imgpath, 0)
         Else
-            ' Split receives only the first character of vbCrLf, so lines split on CR. The
-            ' leftover LF is removed by the whitespace strip below.
-            arr = Trim(imgpath).Split(vbCrLf)
+            ' Lines split on LF, which both CRLF and LF text end with. A leftover CR is removed by
+            ' the whitespace strip below.
+            arr = Trim(imgpath).Split(vbLf)
         End If
         For Each domains As String In arr
             ' All whitespace is removed, including inner spaces. A blank line gives an empty

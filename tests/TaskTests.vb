@@ -22,7 +22,7 @@ Public Class TaskTests
         Dim free As String = Unique("reg")
         Dim id As String = NewTask(New Dictionary(Of String, String) From {
             {"name", "post"}, {"url", "http://localhost/reg"}, {"post", "user={user}&pass={pass}&domain={domain}"},
-            {"user", "demo"}, {"pass", "demo123"}, {"domains", free & vbCrLf & "baidu.com"}, {"ignoreexpr", "taken"}, {"start", "0"}})
+            {"user", "demo"}, {"pass", "demo123"}, {"domains", free & vbLf & "baidu.com"}, {"ignoreexpr", "taken"}, {"start", "0"}})
         Assert.Equal("<return>success: " & free & " registered</return>|<return>failed: baidu.com is taken</return>", Task_Mod.Ajax_DomainReg(id))
         ' 已注册的名字这次成了已占用；baidu.com 被 ignoreexpr 记下，不再请求
         Assert.Equal("<return>failed: " & free & " is taken</return>", Task_Mod.Ajax_DomainReg(id))
