@@ -123,4 +123,20 @@ Public Module App
     Public Function Box(ByVal page As TabPage, ByVal text As String) As CheckBox
         Return page.Controls.OfType(Of CheckBox).First(Function(b) b.Text = text)
     End Function
+
+    ''' <summary>像用户一样右键单击列表的一个单元格（先选中该行，鼠标移到格子上）</summary>
+    Public Sub RightClick(ByVal row As Integer, ByVal column As Integer)
+        Ui(Sub()
+               Dim item As ListViewItem = Form.ListView1.Items(row)
+               item.Selected = True
+               Dim r As Drawing.Rectangle = item.SubItems(column).Bounds
+               Cursor.Position = Form.ListView1.PointToScreen(New Drawing.Point(r.X + 3, r.Y + 3))
+               Raise(Form.ListView1, "OnMouseClick", New MouseEventArgs(MouseButtons.Right, 1, r.X + 3, r.Y + 3, 0))
+           End Sub)
+    End Sub
+
+    ''' <summary>引发控件的受保护事件方法，如 OnClick</summary>
+    Public Sub Raise(ByVal target As Object, ByVal method As String, ByVal args As EventArgs)
+        target.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(target, {args})
+    End Sub
 End Module
