@@ -157,10 +157,12 @@ Public Class MenuTests
     Public Sub SuffixSettingsShowFlagsReloadTheTabs()
         Form.BeginInvoke(New Action(Sub() Raise(Form.Label_MoreSuffix, "OnClick", EventArgs.Empty)))
         Dim dlg As Dialog_Suffix = OpenForm("Dialog_Suffix")
-        Ui(Sub()
-               dlg.Panel1.Controls.OfType(Of CheckBox).First(Function(c) c.Text = ".org").Checked = True
-               dlg.OK_Button.PerformClick()
-           End Sub)
+        ' 像点击一样取窗口上那一点最上面的控件：全选与确定要浮在铺满窗口的面板之上
+        Dim r As Drawing.Rectangle = Ui(Function() dlg.TableLayoutPanel1.Bounds)
+        Assert.Same(dlg.TableLayoutPanel1, Ui(Function() dlg.GetChildAtPoint(New Drawing.Point(r.X + r.Width \ 2, r.Y + r.Height \ 2))))
+        Ui(Sub() dlg.CheckBoxUn.Checked = True)
+        Assert.DoesNotContain("show=""0""", File.ReadAllText(Path.Combine(Dir, "config.xml")))
+        Ui(Sub() dlg.OK_Button.PerformClick())
         Assert.True(WaitFor(Function() Form.TabPage1.Controls.OfType(Of CheckBox).Any(Function(c) c.Text = ".org")))
         Assert.True(Ui(Function() Form.TabPage3.Controls.OfType(Of CheckBox).Any(Function(c) c.Text = ".org")))
         ' 页上的后缀框保存 checked 与 makechecked
