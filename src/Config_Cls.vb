@@ -33,7 +33,7 @@ Public Class Config_Cls
         ' The node gets the next id before insertion, so GetNode can find it afterwards.
         NodeID += 1
         Node.SetAttributeValue("id", "id" & NodeID)
-        Return Func.ConfigXML.RulesXML.DocumentNode.SelectSingleNode(xPath).AppendChild(Node)
+        Return Me.RulesXML.DocumentNode.SelectSingleNode(xPath).AppendChild(Node)
     End Function
 
     Public Function GetAttr(ByVal id As String, ByVal name As String) As String
@@ -143,7 +143,8 @@ Public Class Config_Cls
         Dim node As HtmlAgilityPack.HtmlNodeCollection
         node = xml.DocumentNode.SelectNodes("//*")
         For Each n As HtmlAgilityPack.HtmlNode In node
-            n.Attributes("id").Remove()
+            ' Child elements of an appended node carry no id; removing a missing one does nothing.
+            n.Attributes.Remove("id")
         Next
         SaveLock.WaitOne()
         xml.Save(Me.xmlFilename)
@@ -151,9 +152,11 @@ Public Class Config_Cls
     End Sub
 
     Public Function OuterHtml() As String
-        ' This strips ids from the live document, so later id lookups match nothing.
-        RemoveAllNodeId()
-        Return Me.RulesXML.DocumentNode.WriteContentTo()
+        ' Ids are stripped from a copy, as in Save, so the live document keeps them for lookups.
+        Dim xml As HtmlAgilityPack.HtmlDocument = New HtmlAgilityPack.HtmlDocument
+        xml.LoadHtml(Me.RulesXML.DocumentNode.WriteContentTo)
+        RemoveAllNodeId(xml)
+        Return xml.DocumentNode.WriteContentTo()
     End Function
 
     Private Sub AddNodeId() ' 配置文件初始化时调用 
@@ -166,12 +169,12 @@ Public Class Config_Cls
         Next
     End Sub
 
-    Private Sub RemoveAllNodeId()
+    Private Sub RemoveAllNodeId(ByVal xml As HtmlAgilityPack.HtmlDocument)
         Dim node As HtmlAgilityPack.HtmlNodeCollection
         Dim n As HtmlAgilityPack.HtmlNode
-        node = Me.RulesXML.DocumentNode.SelectNodes("//*")
+        node = xml.DocumentNode.SelectNodes("//*")
         For Each n In node
-            n.Attributes("id").Remove()
+            n.Attributes.Remove("id")
         Next
     End Sub
 

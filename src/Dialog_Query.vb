@@ -17,7 +17,8 @@ Public Class Dialog_Query
         ' only follow the category's enabled state.
         Func.QueryXML.GetNode(Check.Name).SetAttributeValue("show", IIf(Check.Checked, "1", "0"))
         Func.QueryXML.Save()
-        If Func.QueryXML.RulesXML.DocumentNode.SelectSingleNode("//*[@id='" & Check.Name & "']").HasChildNodes Then
+        ' A category with only whitespace inside has no info children, and SelectNodes gives Nothing.
+        If Func.QueryXML.RulesXML.DocumentNode.SelectNodes("//*[@id='" & Check.Name & "']/info") IsNot Nothing Then
             For Each Node As HtmlAgilityPack.HtmlNode In Func.QueryXML.RulesXML.DocumentNode.SelectNodes("//*[@id='" & Check.Name & "']/info")
                 Dim ID As String = Node.GetAttributeValue("id", "")
                 ' The lookup is by Name, which was set from the id attribute, so sub-field ids
@@ -85,7 +86,7 @@ Public Class Dialog_Query
             Dim PointTop As Int32 = i
             Dim CheckLeft As Int32 = NodeCheck.Width
 
-            If Func.QueryXML.RulesXML.DocumentNode.SelectSingleNode("//*[@id='" & Node.GetAttributeValue("id", "") & "']").HasChildNodes Then
+            If Func.QueryXML.RulesXML.DocumentNode.SelectNodes("//*[@id='" & Node.GetAttributeValue("id", "") & "']/info") IsNot Nothing Then
                 For Each Node2 As HtmlAgilityPack.HtmlNode In Func.QueryXML.RulesXML.DocumentNode.SelectNodes("//*[@id='" & Node.GetAttributeValue("id", "") & "']/info")
                     Dim ID2 As String = Node2.GetAttributeValue("id", "")
                     NodeCheck = Nothing

@@ -115,9 +115,10 @@ Public Class DomainReg
             myTask.SetAttributeValue("startdate", StartDate.Value.ToString("yyyy-MM-dd"))
             myTask.SetAttributeValue("startunit", ComboStartUnit.Text)
             myTask.SetAttributeValue("starttime", StartTime.Value.ToString("HH:mm:ss"))
-            myTask.SetAttributeValue("interval", Val(TextInterval.Text))
+            ' Clamped and rounded as in the edit path above.
+            myTask.SetAttributeValue("interval", If(CLng(Val(TextInterval.Text)) < -1, -1, CLng(Val(TextInterval.Text))))
             myTask.SetAttributeValue("intervalunit", ComboIntervalUnit.Text)
-            myTask.SetAttributeValue("duration", Val(TextDuration.Text))
+            myTask.SetAttributeValue("duration", If(CLng(Val(TextDuration.Text)) < -1, -1, CLng(Val(TextDuration.Text))))
             myTask.SetAttributeValue("durationunit", ComboDurationUnit.Text)
 
             myTask.SetAttributeValue("stopexpr", TextStopexpr.Text)

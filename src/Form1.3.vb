@@ -62,9 +62,9 @@ Partial Public Class Form1
         Next
 
         If SubItemsCount < ListView1.Columns.Count Then
-            ' VB declares arrays by upper bound, so sA holds Columns.Count - SubItemsCount + 1
-            ' blank strings.
-            Dim sA(ListView1.Columns.Count - SubItemsCount) As String
+            ' VB declares arrays by upper bound, so sA holds Columns.Count - SubItemsCount blank
+            ' strings, one for each new column.
+            Dim sA(ListView1.Columns.Count - SubItemsCount - 1) As String
             SubItemsCount += ListView1.Columns.Count - SubItemsCount
             For q As Integer = 0 To UBound(sA)
                 sA(q) = ""
@@ -78,7 +78,8 @@ Partial Public Class Form1
         ' Columns may have been added or removed above, so this runs only once the column set is
         ' final.
         ListHeadIndexToVar()
-        StopDomainSEO = False
+        ' A click during the DoEvents above has asked to stop, and that request stands.
+        StopDomainSEO = (Button_SEO.Text = "正在停止")
         Dim SysGetInfo As Boolean = False
 
         If QueryXML.GetInfoCount > 0 Then

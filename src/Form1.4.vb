@@ -165,8 +165,8 @@ Partial Public Class Form1
             Next
         End If
 
-        ' Line is not reset here, so the second set of boxes starts below the rows already used by
-        ' the first set.
+        ' The second set of boxes is on another page, so it starts on its own first row.
+        Line = 0
         mLeft = 62
         MakeDomainTLD.Clear()
         nodes = Func.ConfigXML.RulesXML.DocumentNode.SelectNodes("/config/domain[@show='1']")
@@ -206,18 +206,22 @@ Partial Public Class Form1
         command.Parameters.AddWithValue("@name", tableName)
         Dim dr As SQLiteDataReader = command.ExecuteReader()
         dr.Read()
-        ' True only for a count of exactly 1. The reader is closed so that no statement on
-        ' sqlite_master stays open to lock a later drop.
+        ' True only for a count of exactly 1. The reader and command are closed so that no
+        ' statement on sqlite_master stays open to lock a later drop.
         Result = (dr(0) = 1)
         dr.Close()
+        command.Dispose()
         Return Result
     End Function
     Sub SQLExecute(ByVal SQL As String)
         Dim command As SQLiteCommand = New SQLiteCommand
         command.Connection = Func.conn
         command.CommandText = SQL
-        Dim numb As Integer = command.ExecuteNonQuery()
-        command.Dispose()
+        Try
+            Dim numb As Integer = command.ExecuteNonQuery()
+        Finally
+            command.Dispose()
+        End Try
     End Sub
     Sub ReCreateDataTable()
         Try
@@ -232,13 +236,13 @@ Partial Public Class Form1
                 If dr("name").ToString <> "sqlite_sequence" Then TableNames.Add(dr("name").ToString)
             End While
             dr.Close()
+            command.Dispose()
+            command = Nothing
             ' Every name is read and the reader closed before the first drop, so the schema does
             ' not change while sqlite_master is being listed.
             For Each nTable In TableNames
                 SQLExecute("drop table [" & nTable & "];")
             Next
-            command.Dispose()
-            command = Nothing
             SQLExecute("VACUUM;") '清理无用数据
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.Exclamation, "清理缓存数据发生异常")
@@ -269,7 +273,9 @@ Partial Public Class Form1
                         TableCount = command.ExecuteNonQuery()
                         ' For DDL, ExecuteNonQuery reports the row count of the last insert, so it is no
                         ' test of success; a failing create throws instead.
-                        If ghost.HasChildNodes Then
+                        ' A node with only whitespace inside has no info children, and SelectNodes
+                        ' gives Nothing.
+                        If ghost.SelectNodes("info") IsNot Nothing Then
 
                             For Each Config As HtmlNode In ghost.SelectNodes("info")
                                 ' Each info child becomes one TEXT column named YM_ plus its
@@ -282,7 +288,7 @@ Partial Public Class Form1
                                 TableCount = command.ExecuteNonQuery()
                             Next
                         Else
-                            ' A node without children gets a single column from its own name
+                            ' A node without info children gets a single column from its own name
                             ' attribute.
                             command.CommandText = "alter table YM_" & tableName & " add " &
                                                    "YM_" &

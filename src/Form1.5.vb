@@ -244,7 +244,8 @@ Partial Public Class Form1
     ''' <param name="Maximum">下载文件大小</param>
     ''' <remarks></remarks>
     Private Sub DownProg(ByVal Value As Integer, ByVal Maximum As Integer)
-        ToolStripProgressBar2.Maximum = Maximum
+        ' Without a Content-Length header Maximum is -1, and the bar then follows what has arrived.
+        ToolStripProgressBar2.Maximum = Math.Max(Maximum, Value)
         ToolStripProgressBar2.Value = Value
         ToolStripStatusLabel2.Text = Value & "/" & Maximum & "下载数据中…"
     End Sub    '获取下载进度
@@ -330,7 +331,7 @@ Partial Public Class Form1
             sv.Close()
             sr.Close()
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation, "数据读取失败!")
         End Try
     End Sub
 
@@ -343,8 +344,11 @@ Partial Public Class Form1
         Dim sr As StreamReader
         If File.Exists(FilePath) = True Then
             sr = New StreamReader(FilePath)
-            TextToListView(sr)
-            sr.Close()
+            Try
+                TextToListView(sr)
+            Finally
+                sr.Close()
+            End Try
         End If
 
     End Sub
@@ -509,7 +513,8 @@ Partial Public Class Form1
                 DownComplete(Nothing, "", 0)
             End If
         End If
-        If FileName <> "" Then
+        ' A failed download has already said so, and its one-byte placeholder holds no list.
+        If FileName <> "" And IsErr = 0 Then
             TextToListView(AppPath & FileName, Key)
         End If
         ToolStripStatusLabel2.Text = "操作完毕"

@@ -15,6 +15,7 @@ Partial Public Class Form1
         Dim ContentLength As Integer = 0
         Dim FileName As String = System.IO.Path.GetFileName(DomainURL)
         Dim MyFileStream As IO.MemoryStream
+        Dim myHttpWebResponse As HttpWebResponse = Nothing
         ' Downloaded archives are relabelled with the ".nx" extension, which is the extension the
         ' file-import menu routes through the two-argument TextToListView overload.
         FileName = FileName.Replace(".rar", ".nx")
@@ -23,13 +24,14 @@ Partial Public Class Form1
             ' With Proxy set to Nothing the request goes straight to the host instead of through
             ' the system proxy settings.
             myHttpWebRequest.Proxy = Nothing
-            Dim myHttpWebResponse As HttpWebResponse = CType(myHttpWebRequest.GetResponse(), HttpWebResponse)
+            myHttpWebResponse = CType(myHttpWebRequest.GetResponse(), HttpWebResponse)
             Dim length As Long = myHttpWebResponse.ContentLength
             ContentLength = CInt(length)
             ' Progress is reset to zero of the expected total before any data arrives; Invoke runs
             ' DownProg on the form's thread.
             Invoke(dm, 0, ContentLength)
-            MyFileStream = New IO.MemoryStream(CInt(length))
+            ' ContentLength is -1 when the server sends no Content-Length, so no capacity is given.
+            MyFileStream = New IO.MemoryStream()
             Using MyFileStream
                 Dim myStream As IO.Stream = myHttpWebResponse.GetResponseStream
                 Dim DownLenght As Long = 0
@@ -59,6 +61,7 @@ Partial Public Class Form1
         Catch ex As System.Exception
             Dim BinaryData As Byte()
             BinaryData = Nothing
+            If myHttpWebResponse IsNot Nothing Then myHttpWebResponse.Close()
             MsgBox(ex.Message, 0, "数据获取失败!")
             Invoke(dc, New Byte() {0}, FileName, 1)
         End Try
@@ -209,9 +212,9 @@ Partial Public Class Form1
 
         ' 通过判断单元格的hashcode确定所在列序号
         For i = 0 To item.SubItems.Count - 1
-            ' Returns 1 when the cell under (x, y) is one of the row's cells and 0 otherwise; the
-            ' loop index is not returned. item and subItem are set even when 0 is returned.
-            If item.SubItems(i).GetHashCode = subItem.GetHashCode Then Return 1
+            ' Returns the column index of the cell under (x, y), or 0 when none matches. item and
+            ' subItem are set even when 0 is returned.
+            If item.SubItems(i).GetHashCode = subItem.GetHashCode Then Return i
         Next
         Return 0
 
@@ -312,6 +315,7 @@ Partial Public Class Form1
             e.Graphics.FillRectangle(Brushes.White, e.Bounds)
         End If
         e.Graphics.DrawString(Me.Combo_RegExp.Items.Item(e.Index).ToString(), font, Brushes.Blue, New Point(3, e.Bounds.Y + 3))
+        font.Dispose()
     End Sub
 
     Private Sub Combo_RegExp_MeasureItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs) Handles Combo_RegExp.MeasureItem

@@ -37,7 +37,12 @@ Public Class FormTask
                 TaskParm(2) = t.GetAttributeValue("lasttime", "")
 
                 ' A missing start attribute reads as 0, so such a task shows as paused.
-                TaskParm(3) = If(t.GetAttributeValue("start", 0) <> 1, "已经暂停", Task_GetNextRunTime(t.GetAttributeValue("id", ""), False))
+                ' A start date or time that does not parse shows its error here instead.
+                Try
+                    TaskParm(3) = If(t.GetAttributeValue("start", 0) <> 1, "已经暂停", Task_GetNextRunTime(t.GetAttributeValue("id", ""), False))
+                Catch ex As Exception
+                    TaskParm(3) = ex.Message
+                End Try
 
                 TaskParm(4) = t.GetAttributeValue("result", "")
                 Dim item As ListViewItem
@@ -135,6 +140,7 @@ Public Class FormTask
             Else
                 t.SetAttributeValue("start", CStr(1))
             End If
+            ConfigXML.Save()
             ' The list is reloaded so the next-run column shows the new state.
             loadData()
         End If

@@ -1,6 +1,7 @@
 Module Task_Mod
     Dim Task_DateInterval As New Hashtable
-    Dim Task_IgnoreList As New Hashtable
+    ' Worker threads of different tasks write this table at once, so it is synchronized.
+    Dim Task_IgnoreList As Hashtable = Hashtable.Synchronized(New Hashtable)
     ''' <summary>
     ''' Fills the unit table before the scheduler thread starts, because Task_GetNextRunTime looks
     ''' up startunit, intervalunit and durationunit here. Bare and 每-prefixed names map to the same
@@ -42,8 +43,15 @@ Module Task_Mod
                     ' so one task never gets two worker threads at once.
                     If ((result_s <> "任务完成") And (result_s <> "正在运行")) And node.GetAttributeValue("start", 0) = 1 Then
                         Dim isrun As Boolean = False
-                        Dim nextTime As String = Task_GetNextRunTime(node.GetAttributeValue("id", "").ToString(), isrun)
-                        If isrun Then
+                        Dim nextTime As String
+                        ' A start date or time that does not parse leaves the task unrun instead of
+                        ' ending this thread.
+                        Try
+                            nextTime = Task_GetNextRunTime(node.GetAttributeValue("id", "").ToString(), isrun)
+                        Catch ex As Exception
+                        End Try
+                        ' Only register tasks have a worker to clear the running mark again.
+                        If isrun And node.GetAttributeValue("type", "") = "register" Then
                             ' The marker and lasttime are saved before the worker starts, so the
                             ' next 10 ms pass sees the task as running. Later scheduling is
                             ' measured from this lasttime.
@@ -113,9 +121,9 @@ Module Task_Mod
         End If
         Dim arr As String()
         Dim domain As String
-        ' Without a {domain} slot in post or a {0} slot in url, the whole domains text is sent as
-        ' one request. Otherwise it is split per line.
-        If Not postdata.Contains("{domain}") And Not posturl.Contains("{0}") Then
+        ' Without a {domain} slot in post or a {0} or {domain} slot in url, the whole domains text
+        ' is sent as one request. Otherwise it is split per line.
+        If Not postdata.Contains("{domain}") And Not posturl.Contains("{0}") And Not posturl.Contains("{domain}") Then
             ReDim arr(0)
             arr.SetValue(imgpath, 0)
         Else
@@ -143,9 +151,11 @@ Module Task_Mod
             postdata = node.GetAttributeValue("post", "") & ""
             Try
                 Dim request As System.Net.HttpWebRequest
-                ' The url takes the domain through String.Format, so its slot is {0}. A failure
-                ' here is caught and recorded as that domain's entry.
-                request = System.Net.HttpWebRequest.Create(String.Format(posturl, domain))
+                ' The url takes the domain through String.Format, so its slot is {0}; the tags
+                ' {domains}, {domain}, {user} and {pass} become the slots {0}, {0}, {1} and {2}. A
+                ' failure here is caught and recorded as that domain's entry.
+                posturl = Replace(Replace(Replace(Replace(posturl, "{domains}", "{0}"), "{domain}", "{0}"), "{user}", "{1}"), "{pass}", "{2}")
+                request = System.Net.HttpWebRequest.Create(String.Format(posturl, domain, node.GetAttributeValue("user", "") & "", node.GetAttributeValue("pass", "") & ""))
                 request.Proxy = Nothing
                 request.UserAgent = "Mozilla/4.0 (compatible; MSIE 6.0; Windows NT 5.1; SV1)"
                 request.Headers.Add("Accept-Encoding", "gzip, deflate")
@@ -162,8 +172,7 @@ Module Task_Mod
                     postdata = Replace(postdata, "{user}", node.GetAttributeValue("user", "") & "")
                     postdata = Replace(postdata, "{pass}", node.GetAttributeValue("pass", "") & "")
                     If postdata <> "" Then
-                        ' ASCII encoding turns non-ASCII characters into '?'.
-                        Dim byteArray As Byte() = System.Text.Encoding.ASCII.GetBytes(postdata)
+                        Dim byteArray As Byte() = System.Text.Encoding.UTF8.GetBytes(postdata)
                         request.ContentLength = byteArray.Length
                         ' For a post, this overrides any contenttype attribute set above.
                         request.ContentType = "application/x-www-form-urlencoded"
@@ -265,8 +274,12 @@ tiao:
                     End If
                 End If
                 If dt_startunit = "每天" Then
-                    If DateAndTime.DateDiff(DateInterval.Second, dt_start, lasttime) >= 0 Then
+                    ' Run once a day: done when lasttime is at or after today's start, waiting
+                    ' until today's start time otherwise.
+                    If DateAndTime.DateDiff(DateInterval.Second, dt_interval_sendmailtime, lasttime) >= 0 Then
                         Return CDate(DateAndTime.DateAdd(Task_DateInterval.Item(dt_startunit), 1, Now)).ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
+                    ElseIf DateAndTime.DateDiff(DateInterval.Second, dt_interval_sendmailtime, Now) < 0 Then
+                        Return dt_interval_sendmailtime.ToString("yyyy-MM-dd HH:mm:ss")
                     Else
                         IsRun = True
                         Return DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
@@ -306,9 +319,14 @@ tiao:
             IsRun = True
             Return DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
         End If
-        ' Later runs anchor the window to lasttime's date rather than today's.
+        ' Later runs anchor the window to lasttime's date, so a window that runs past midnight
+        ' goes on; once that window has ended, today's window is the one that counts.
         dt_interval_sendmailtime = dt_lastsendtime.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
         dt_end_sendmailtime = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_interval_sendmailtime)
+        If DateAndTime.DateDiff("s", dt_end_sendmailtime, Now) > 0 Then
+            dt_interval_sendmailtime = DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
+            dt_end_sendmailtime = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_interval_sendmailtime)
+        End If
         If DateAndTime.DateDiff("s", dt_interval_sendmailtime, Now) < 0 Then
             Return DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
         End If

@@ -15,15 +15,15 @@ Module m_RegEx
         strfrom = template_Replace(排版格式, List)
         strfrom = Replace(strfrom, "\n", Chr(13) + Chr(10))
         strfrom = Replace(strfrom, "\t", Chr(9))
-        regExMatches = Regex.Matches(文本内容, 正则表达式, RegexOptions.IgnoreCase)
+        regExMatches = Regex.Matches(文本内容, 正则表达式, sRegexOptions)
         For Each regExMatch In regExMatches
             strtmp = strfrom
             For i = 1 To regExMatch.Groups.Count - 1
                 If regExMatch.Groups(i).ToString <> "" Then
                     ' A bracketed part such as "[Name: $1]" loses its brackets when group 1 has
                     ' text and is dropped when the group is empty. The non-digit lookahead keeps
-                    ' $1 from matching $10.
-                    strtmp = Regex.Replace(strtmp, "\[(.*?)\$" & CStr(i) & "(?=[^\d])(.*?)\]|\$" & CStr(i) & "(?=[^\d])|\$" & CStr(i) & "$", "${1}" & regExMatch.Groups(i).ToString & "$2", RegexOptions.IgnoreCase)
+                    ' $1 from matching $10. A "$" in the group's text is doubled so it stays text.
+                    strtmp = Regex.Replace(strtmp, "\[(.*?)\$" & CStr(i) & "(?=[^\d])(.*?)\]|\$" & CStr(i) & "(?=[^\d])|\$" & CStr(i) & "$", "${1}" & regExMatch.Groups(i).ToString.Replace("$", "$$") & "$2", RegexOptions.IgnoreCase)
                 Else
                     strtmp = Regex.Replace(strtmp, "\[(.*?)\$" & CStr(i) & "(?=[^\d])(.*?)\]|\$" & CStr(i) & "(?=[^\d])|\$" & CStr(i) & "$", "", RegexOptions.IgnoreCase)
                 End If

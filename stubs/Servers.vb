@@ -165,12 +165,16 @@ Public Module Servers
 
         Dim gzip As Boolean = headers.ContainsKey("Accept-Encoding") AndAlso headers("Accept-Encoding").Contains("gzip")
         If gzip Then content = Compress(content)
+        ' 列表文件像许多下载服务器那样分块发送，不带 Content-Length
+        Dim chunked As Boolean = path.StartsWith("/DomainName/")
         Dim head As String = "HTTP/1.1 " & status & vbCrLf & "Content-Type: " & type & vbCrLf &
             If(gzip, "Content-Encoding: gzip" & vbCrLf, "") &
-            "Content-Length: " & content.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
+            If(chunked, "Transfer-Encoding: chunked", "Content-Length: " & content.Length) & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
+        If chunked Then head &= content.Length.ToString("x") & vbCrLf
         Dim headBytes As Byte() = Encoding.ASCII.GetBytes(head)
         stream.Write(headBytes, 0, headBytes.Length)
         stream.Write(content, 0, content.Length)
+        If chunked Then stream.Write(Encoding.ASCII.GetBytes(vbCrLf & "0" & vbCrLf & vbCrLf), 0, 7)
     End Sub
 
     Private Function Parse(ByVal text As String) As Dictionary(Of String, String)

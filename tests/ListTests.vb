@@ -83,6 +83,13 @@ Public Class ListTests
         PickFile(file)
         Assert.True(WaitFor(Function() Form.ListView1.Items.Count = 2))
         Assert.Equal({"hello.com", "a-1.com"}, Column(1))
+        ' 读不出的文件要告诉用户
+        Dim bad As String = Path.Combine(Dir, "bad.nx")
+        IO.File.WriteAllText(bad, "not a list")
+        Click(Form.从文件导入ToolStripMenuItem)
+        PickFile(bad)
+        Assert.NotNull(Answer("OK"))
+        Assert.Equal(2, Column(1).Length)
     End Sub
 
     <Fact>

@@ -121,8 +121,14 @@ Public Class MenuTests
         Assert.True(sorter.Compare(item("b"), item("a")) < 0)
     End Sub
 
+    ''' <summary>让“收录”组里只有空白，像手工排版过的 query.xml 那样</summary>
+    Private Shared Sub SpaceInsideSeo()
+        Ui(Sub() Func.QueryXML.RulesXML.DocumentNode.SelectSingleNode("/query/seo").AppendChild(Func.QueryXML.RulesXML.CreateTextNode(vbLf & "  ")))
+    End Sub
+
     <Fact>
     Public Sub QuerySettingsSaveShowFlagsAndNodeRules()
+        SpaceInsideSeo()
         Click(Form.域名查询配置ToolStripMenuItem)
         Dim dlg As Dialog_Query = OpenForm("Dialog_Query")
         Dim dateBox As CheckBox = Ui(Function() dlg.Panel1.Controls.OfType(Of CheckBox).First(Function(c) c.Text = "注册日期"))
@@ -131,8 +137,13 @@ Public Class MenuTests
         Ui(Sub() dlg.CheckBoxUn.Checked = True)
         Assert.Contains("name=""注册日期"" show=""1""", File.ReadAllText(Path.Combine(Dir, "query.xml")))
 
-        ' 右键单击“收录”打开编辑，改缓存时间后保存
+        ' 类别可以关掉再打开
         Dim seo As CheckBox = Ui(Function() dlg.Panel1.Controls.OfType(Of CheckBox).First(Function(c) c.Text = "收录"))
+        Ui(Sub() seo.Checked = False)
+        Assert.Contains("name=""收录"" show=""0""", File.ReadAllText(Path.Combine(Dir, "query.xml")))
+        Ui(Sub() seo.Checked = True)
+
+        ' 右键单击“收录”打开编辑，改缓存时间后保存
         Form.BeginInvoke(New Action(Sub()
                                         ' 右键单击时 Mono 记下菜单的来源控件
                                         GetType(ContextMenuStrip).GetMethod("SetSourceControl", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(dlg.ContextMenuStrip1, {seo})
@@ -182,6 +193,7 @@ Public Class MenuTests
 
     <Fact>
     Public Sub ClearCacheEmptiesAndRemakesTheTables()
+        SpaceInsideSeo()
         Ui(Sub()
                Dim cmd As New System.Data.SQLite.SQLiteCommand("INSERT INTO YM_whois (domain,YM_注册状态) VALUES('x.com','已注册')", Func.conn)
                cmd.ExecuteNonQuery()
@@ -190,6 +202,8 @@ Public Class MenuTests
         Assert.Equal("确定清空缓存数据？", Answer("OK"))
         Assert.Equal("清理完毕", Answer("OK"))
         Dim count As Long = Ui(Function() New System.Data.SQLite.SQLiteCommand("SELECT COUNT(YM_注册状态) FROM YM_whois", Func.conn).ExecuteScalar())
+        Assert.Equal(0L, count)
+        count = Ui(Function() New System.Data.SQLite.SQLiteCommand("SELECT COUNT(YM_收录) FROM YM_seo", Func.conn).ExecuteScalar())
         Assert.Equal(0L, count)
     End Sub
 

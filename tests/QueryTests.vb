@@ -71,5 +71,23 @@ Public Class QueryTests
         Threading.Thread.Sleep(1000)
         Dim states As String() = Column(Ui(Function() Form.ListView1.Columns.Cast(Of ColumnHeader).First(Function(c) c.Text = "注册状态").Index))
         Assert.Contains("", states)
+        ' 准备时（按钮已是“停止”）的一次单击也停下这次查询，一个也不查
+        Load(Enumerable.Range(1, 400).Select(Function(i) "m" & i & ".com").ToArray())
+        Ui(Sub() Form.ThreadCount_SEO.Text = "1")
+        Ui(Sub()
+               Form.BeginInvoke(New Action(Sub() Form.Button_SEO.PerformClick()))
+               Form.Button_SEO.PerformClick()
+           End Sub)
+        Assert.True(WaitFor(Function() Form.Button_SEO.Text = "SEO查询" And Form.Button_SEO.Enabled, 5))
+        Threading.Thread.Sleep(500)
+        states = Column(Ui(Function() Form.ListView1.Columns.Cast(Of ColumnHeader).First(Function(c) c.Text = "注册状态").Index))
+        Assert.All(states, Sub(s) Assert.Equal("", s))
+    End Sub
+
+    <Fact>
+    Public Sub MatchRulesKeepTheCallersOptionsAndDollarsInTheText()
+        Assert.Equal("", 域名查询.m_RegEx.RegExgetString("Name: ABC", "name: (\w+)", "$1", RegexOptions.None))
+        Assert.Equal("ABC", 域名查询.m_RegEx.RegExgetString("Name: ABC", "name: (\w+)", "$1", RegexOptions.IgnoreCase))
+        Assert.Equal("售价 $2 起", 域名查询.m_RegEx.RegExgetString("价格：售价 $2 起", "价格：(.+)", "$1", RegexOptions.IgnoreCase))
     End Sub
 End Class

@@ -38,6 +38,11 @@ Public Class TaskTests
         Dim wrong As String = NewTask(New Dictionary(Of String, String) From {
             {"name", "wrong"}, {"url", "http://localhost/reg?user=demo&pass=nope&domain={0}"}, {"domains", Unique("w")}, {"start", "0"}})
         Assert.Equal("<return>failed: wrong user or password</return>", Task_Mod.Ajax_DomainReg(wrong))
+        ' 帮助里的标签 {user} {pass} {domain} 也可以写在地址里
+        Dim tags As String = NewTask(New Dictionary(Of String, String) From {
+            {"name", "tags"}, {"url", "http://localhost/reg?user={user}&pass={pass}&domain={domain}"},
+            {"user", "demo"}, {"pass", "demo123"}, {"domains", "qq.com" & vbCrLf & free}, {"start", "0"}})
+        Assert.Equal("<return>failed: qq.com is taken</return>|<return>failed: " & free & " is taken</return>", Task_Mod.Ajax_DomainReg(tags))
     End Sub
 
     <Fact>
@@ -70,8 +75,17 @@ Public Class TaskTests
         Assert.False(run)
 
         ' 每天：今天执行过，下次是明天的开始时间
-        Dim daily As String = NewTask(New Dictionary(Of String, String) From {{"startdate", yesterday}, {"starttime", "00:00:00"}, {"startunit", "每天"}, {"interval", "0"}, {"duration", "0"}, {"lasttime", stamp(Now.AddMinutes(-1))}})
-        Assert.Equal(Now.AddDays(1).ToString("yyyy-MM-dd") & " 00:00:00", Task_Mod.Task_GetNextRunTime(daily, False))
+        Dim daily As New Dictionary(Of String, String) From {{"startdate", yesterday}, {"starttime", "00:00:00"}, {"startunit", "每天"}, {"interval", "0"}, {"duration", "0"}, {"lasttime", stamp(Now.AddMinutes(-1))}}
+        Assert.Equal(Now.AddDays(1).ToString("yyyy-MM-dd") & " 00:00:00", Task_Mod.Task_GetNextRunTime(NewTask(daily), False))
+        ' 昨天执行过：今天到了开始时间就执行，没到就等今天的开始时间
+        daily("lasttime") = yesterday & " 00:00:01"
+        run = False
+        Task_Mod.Task_GetNextRunTime(NewTask(daily), run)
+        Assert.True(run)
+        daily("starttime") = "23:59:59"
+        run = False
+        Assert.Equal(today & " 23:59:59", Task_Mod.Task_GetNextRunTime(NewTask(daily), run))
+        Assert.False(run)
 
         ' 每天在窗口内每隔 1 分执行：过了间隔就执行，没过就等到上次加 1 分
         Dim every As New Dictionary(Of String, String) From {{"startdate", yesterday}, {"starttime", "00:00:00"}, {"startunit", "每天"}, {"interval", "1"}, {"intervalunit", "分"}, {"duration", "1"}, {"durationunit", "天"}, {"lasttime", stamp(Now.AddMinutes(-2))}}
@@ -83,10 +97,18 @@ Public Class TaskTests
         run = False
         Assert.Equal(CStr(CDate(stamp(last)).AddMinutes(1)), Task_Mod.Task_GetNextRunTime(NewTask(every), run))
         Assert.False(run)
+        ' 上次在昨天的窗口里：今天的窗口照样执行
+        every("lasttime") = yesterday & " 12:00:00"
+        run = False
+        Task_Mod.Task_GetNextRunTime(NewTask(every), run)
+        Assert.True(run)
     End Sub
 
     <Fact>
     Public Sub SchedulerRunsAStartedTaskAndStopexprPausesIt()
+        ' 开始日期读不出的任务与不是 register 的任务都不妨碍计划线程
+        NewTask(New Dictionary(Of String, String) From {{"name", "bad"}, {"type", "register"}, {"startdate", ""}, {"starttime", ""}, {"start", "1"}})
+        Dim other As String = NewTask(New Dictionary(Of String, String) From {{"name", "other"}, {"type", "mail"}, {"startdate", Now.AddDays(-1).ToString("yyyy-MM-dd")}, {"starttime", "00:00:00"}, {"startunit", "单次"}, {"interval", "0"}, {"duration", "0"}, {"start", "1"}})
         Dim free As String = Unique("sched")
         Dim id As String = NewTask(New Dictionary(Of String, String) From {
             {"name", "sched"}, {"type", "register"}, {"url", "http://localhost/reg"}, {"post", "user={user}&pass={pass}&domain={domain}"},
@@ -96,6 +118,7 @@ Public Class TaskTests
         Assert.True(WaitFor(Function() Func.ConfigXML.Task(id).GetAttributeValue("result", "") = "success: " & free & " registered"))
         Assert.NotEqual("", Ui(Function() Func.ConfigXML.Task(id).GetAttributeValue("lasttime", "")))
         Assert.Contains("start=""0""", File.ReadAllText(Path.Combine(Dir, "config.xml")))
+        Assert.NotEqual("正在运行", Ui(Function() Func.ConfigXML.Task(other).GetAttributeValue("result", "")))
     End Sub
 
     <Fact>
@@ -146,6 +169,13 @@ Public Class TaskTests
         Ui(Sub() list.刷新ToolStripMenuItem.PerformClick())
         row = Ui(Function() list.TaskList.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "界面任务"))
         Assert.Equal("任务完成", Ui(Function() row.SubItems(4).Text))
+        ' 暂停立即存进 config.xml
+        Ui(Sub()
+               row.Selected = True
+               list.开启任务ToolStripMenuItem.PerformClick()
+           End Sub)
+        Assert.Matches("name=""界面任务""[^>]* start=""0""", File.ReadAllText(Path.Combine(Dir, "config.xml")))
+        row = Ui(Function() list.TaskList.Items.Cast(Of ListViewItem).First(Function(i) i.SubItems(1).Text = "界面任务"))
         Ui(Sub() row.Selected = True)
         Click(list.删除任务ToolStripMenuItem)
         Assert.Equal("确定删除计划任务 [界面任务] ？", Answer("Yes"))

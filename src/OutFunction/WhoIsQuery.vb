@@ -73,6 +73,9 @@ Namespace OutFunction
                 tcp.Connect(server, port)
             Catch ex As SocketException
                 content = "查询失败:连接 Whois 服务器失败 ,请检查您输入的域名是否正确！！ "
+                ' With no connection there is no stream to read, so this message is the answer.
+                tcp.Close()
+                Return content
             End Try
             Try
                 domain += vbCrLf
