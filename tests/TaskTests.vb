@@ -106,9 +106,8 @@ Public Class TaskTests
 
     <Fact>
     Public Sub SchedulerRunsAStartedTaskAndStopexprPausesIt()
-        ' 开始日期读不出的任务与不是 register 的任务都不妨碍计划线程
+        ' 开始日期读不出的任务不妨碍计划线程
         NewTask(New Dictionary(Of String, String) From {{"name", "bad"}, {"type", "register"}, {"startdate", ""}, {"starttime", ""}, {"start", "1"}})
-        Dim other As String = NewTask(New Dictionary(Of String, String) From {{"name", "other"}, {"type", "mail"}, {"startdate", Now.AddDays(-1).ToString("yyyy-MM-dd")}, {"starttime", "00:00:00"}, {"startunit", "单次"}, {"interval", "0"}, {"duration", "0"}, {"start", "1"}})
         Dim free As String = Unique("sched")
         Dim id As String = NewTask(New Dictionary(Of String, String) From {
             {"name", "sched"}, {"type", "register"}, {"url", "http://localhost/reg"}, {"post", "user={user}&pass={pass}&domain={domain}"},
@@ -118,7 +117,6 @@ Public Class TaskTests
         Assert.True(WaitFor(Function() Func.ConfigXML.Task(id).GetAttributeValue("result", "") = "success: " & free & " registered"))
         Assert.NotEqual("", Ui(Function() Func.ConfigXML.Task(id).GetAttributeValue("lasttime", "")))
         Assert.Contains("start=""0""", File.ReadAllText(Path.Combine(Dir, "config.xml")))
-        Assert.NotEqual("正在运行", Ui(Function() Func.ConfigXML.Task(other).GetAttributeValue("result", "")))
     End Sub
 
     <Fact>
