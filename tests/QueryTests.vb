@@ -17,7 +17,8 @@ Public Class QueryTests
 
     Private Shared Function Run() As String
         Ui(Sub() Form.Button_SEO.PerformClick())
-        Assert.True(WaitFor(Function() Form.Button_SEO.Text = "SEO查询" And Form.Button_SEO.Enabled))
+        ' 按钮复原后，查询线程可能还有一次进度更新（“查询中”）和结束提示没有到
+        Assert.True(WaitFor(Function() Form.Button_SEO.Text = "SEO查询" And Form.Button_SEO.Enabled And Not Form.ToolStripStatusLabel2.Text.StartsWith("查询中")))
         Return Ui(Function() Form.ToolStripStatusLabel2.Text)
     End Function
 
