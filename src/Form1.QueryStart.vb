@@ -162,12 +162,12 @@ Partial Public Class Form1
                             If LvisubItems.Item(M_ListHeadIndex.Item(C_ID)).Text = "" Then
                                 ChaCount += 1
                                 change = 1
-                            ElseIf LvisubItems.Item(M_ListHeadIndex.Item(C_ID)).ForeColor = Color.Red Or LvisubItems.Item(M_ListHeadIndex.Item(C_ID)).text = "复查" Then
+                            ElseIf LvisubItems.Item(M_ListHeadIndex.Item(C_ID)).ForeColor = Color.Red Or LvisubItems.Item(M_ListHeadIndex.Item(C_ID)).Text = "复查" Then
                                 LI.SubItems.Item(M_ListHeadIndex.Item(C_ID)).Text = "复查"
                                 LI.SubItems.Item(M_ListHeadIndex.Item(C_ID)).ForeColor = Color.FromArgb(255, 36, 255)
                                 ChaCount += 1
                                 change = 2
-                            ElseIf LvisubItems.Item(M_ListHeadIndex.Item(C_ID)).text = "更新缓存" Then
+                            ElseIf LvisubItems.Item(M_ListHeadIndex.Item(C_ID)).Text = "更新缓存" Then
                                 LI.SubItems.Item(M_ListHeadIndex.Item(C_ID)).Text = "更新缓存"
                                 LI.SubItems.Item(M_ListHeadIndex.Item(C_ID)).ForeColor = Color.FromArgb(255, 36, 255)
                                 ChaCount += 1
@@ -214,7 +214,7 @@ Partial Public Class Form1
                 Dim ID As String
                 ID = N.GetAttributeValue("id", "")
                 ' Each group gets ThreadCount background threads, each started with the group id.
-                For suman As Integer = 1 To ThreadCount
+                For i As Integer = 1 To ThreadCount
                     Dim t As Thread
 
                     t = New Thread(AddressOf DomainSEOCha)

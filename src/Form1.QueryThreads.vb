@@ -81,9 +81,7 @@ Partial Public Class Form1
                     Else
                         '将日期类型格式化
                         If Not dataChil.GetAttributeValue("format", "") & "" = "" And IsDate(resultString) Then
-                            Dim TmpDate As Date
-                            TmpDate = CType(resultString, Date)
-                            resultString = TmpDate.ToString(dataChil.GetAttributeValue("format", ""))
+                            resultString = CDate(resultString).ToString(dataChil.GetAttributeValue("format", ""))
                         End If
                         '域名查询注册状态  域名未注册显示为绿色，已注册显示为红色
                         If (data.Name = "sys" And dataChil.GetAttributeValue("name", "") & "" = "注册状态" And data.GetAttributeValue("name", "") & "" = "域名查询") Then
@@ -140,11 +138,10 @@ Partial Public Class Form1
 
     '域名SEO查询线程
     Private Sub DomainSEOCha(ByVal headKey As String)
-        Dim loopCount As Integer = 0
         Dim ThreadKey As String
-        Dim delpc2 As New Delegate_DomainSEOToList(AddressOf DomainSEOToList)
-        Dim delpc3 As New Delegate_ProgAdd(AddressOf ProgAdd)
-        Dim delpc4 As New Delegate_ThreadEnd(AddressOf ThreadEnd)
+        Dim toListCall As New Delegate_DomainSEOToList(AddressOf DomainSEOToList)
+        Dim progAddCall As New Delegate_ProgAdd(AddressOf ProgAdd)
+        Dim threadEndCall As New Delegate_ThreadEnd(AddressOf ThreadEnd)
         Dim SEOInstance As New SEO
         While ThreadDomainList(headKey).Count > 0 And Func.StopDomainSEO = False
             DomainChaLock.WaitOne()
@@ -161,11 +158,11 @@ Partial Public Class Form1
             DomainChaLock.ReleaseMutex()
             ' Cha runs here on the worker thread, because arguments are evaluated before Invoke;
             ' only the list update in DomainSEOToList runs on the UI thread.
-            Me.Invoke(delpc2, New Object() {ThreadKey, headKey, SEOInstance.Cha(headKey, ThreadKey)})   '调用查询函数
-            Me.Invoke(delpc3)
+            Me.Invoke(toListCall, New Object() {ThreadKey, headKey, SEOInstance.Cha(headKey, ThreadKey)})   '调用查询函数
+            Me.Invoke(progAddCall)
         End While
         If Func.StopDomainSEO Then
-            Me.Invoke(delpc4, New Object() {1})
+            Me.Invoke(threadEndCall, New Object() {1})
         End If
     End Sub
 
