@@ -25,7 +25,7 @@ Partial Public Class Form1
         CreateDataTable()
         CreateQueryCheckBox()
 
-        Me.Text = "新兴万能域名批量查询工具 V3.0.0"
+        Me.Text = "新兴万能域名批量查询工具 V" & CurrentVersion
         System.Net.ServicePointManager.Expect100Continue = False
         ListView1.ContextMenuStrip = ContextMenuStrip1
 
@@ -54,22 +54,21 @@ Partial Public Class Form1
         Dim i As Byte
         Dim th As Threading.Thread
 
-        Dim DateTime As DateTime = Now()
+        Dim loadTime As DateTime = Now()
         Combo_DelDate.DropDownHeight = 200
         Combo_DelDate.DropDownStyle = ComboBoxStyle.DropDownList
         Combo_DelDate.Items.Add("所有未删除")
         For i = 0 To 4
-            Combo_DelDate.Items.Add(DateAdd(DateInterval.Day, i, DateTime).Date.ToString("yyyy-MM-dd"))
+            Combo_DelDate.Items.Add(DateAdd(DateInterval.Day, i, loadTime).Date.ToString("yyyy-MM-dd"))
         Next
         Combo_DelDate.Items.Add("所有已删除")
-        Combo_DelDate.Items.Add(DateAdd(DateInterval.Day, -1, DateTime).Date.ToString("yyyy-MM-dd"))
+        Combo_DelDate.Items.Add(DateAdd(DateInterval.Day, -1, loadTime).Date.ToString("yyyy-MM-dd"))
         Combo_DelDate.SelectedIndex = Combo_DelDate.Items.Count - 1
         For i = 2 To 7
-            Combo_DelDate.Items.Add(DateAdd(DateInterval.Day, -i, DateTime).Date.ToString("yyyy-MM-dd"))
+            Combo_DelDate.Items.Add(DateAdd(DateInterval.Day, -i, loadTime).Date.ToString("yyyy-MM-dd"))
         Next
         Dim pos As Integer
         Dim N As CheckBox
-        pos = 32
         pos = 32
         For i = 0 To 3
             N = New CheckBox
@@ -168,7 +167,7 @@ Partial Public Class Form1
         Dim CheckVerURL() As String = {"http", ":", "//", "w", "w", "w", ".", "soft", "update", ".", "exam", "ple" _
             , "/", "F", "i", "l", "e", "/", "do", "main", "/", "Do", "main", "_", "Ve", "rs", "ion", ".", "as", "p"}
         Try
-            CheckVerHTML = Func.getHTML(Join(CheckVerURL, ""), "POST", System.Text.Encoding.GetEncoding("UTF-8"), "act=w0idc&ver=3.0.0")
+            CheckVerHTML = Func.getHTML(Join(CheckVerURL, ""), "POST", System.Text.Encoding.GetEncoding("UTF-8"), "act=w0idc&ver=" & CurrentVersion)
             If CheckVerHTML.IndexOf("xml version") <> -1 Then
                 Dim fun As New Delegate_CheckVerOK(AddressOf CheckVerOK)
                 Invoke(fun, CheckVerHTML)
@@ -214,7 +213,6 @@ Partial Public Class Form1
         Dim i As Integer
 
         Dim DateStr As String
-        Dim DateStr2 As String
 
         DownloadDatelist.Clear()
         If Combo_DelDate.Text = "所有已删除" Then
@@ -225,8 +223,8 @@ Partial Public Class Form1
 
         ElseIf Combo_DelDate.Text = "所有未删除" Then
             For i = 0 To 4
-                DateStr2 = DateAdd(DateInterval.Day, i, Today).Date.ToString("yyyy-MM-dd")
-                DownloadDatelist.Add(DateStr2)
+                DateStr = DateAdd(DateInterval.Day, i, Today).Date.ToString("yyyy-MM-dd")
+                DownloadDatelist.Add(DateStr)
             Next
 
         Else
@@ -256,20 +254,18 @@ Partial Public Class Form1
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Function GZipDecompress(ByVal stream As System.IO.Stream) As Byte()
-        Dim baffer(99) As Byte '缓冲区大小 
+        Dim buffer(99) As Byte '缓冲区大小 
         Dim readCount As Integer = 0
         Using gzip As New System.IO.Compression.GZipStream(stream, System.IO.Compression.CompressionMode.Decompress)
             Using mstream As New System.IO.MemoryStream
-                While (InlineAssignHelper(readCount, gzip.Read(baffer, 0, baffer.Length))) <> 0
-                    mstream.Write(baffer, 0, readCount) '将baffer数组里边的内容,从0开始读,一直读到readcount指定的位置,结束. 
+                readCount = gzip.Read(buffer, 0, buffer.Length)
+                While readCount <> 0
+                    mstream.Write(buffer, 0, readCount) '将buffer数组里边的内容,从0开始读,一直读到readcount指定的位置,结束. 
+                    readCount = gzip.Read(buffer, 0, buffer.Length)
                 End While
                 Return mstream.ToArray
             End Using
         End Using
-    End Function
-    Private Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-        target = value
-        Return value
     End Function
     ''' <summary>
     ''' 解密数据
@@ -474,8 +470,7 @@ Partial Public Class Form1
     ''' <remarks></remarks>
     Private Function getFileLen(ByVal FileName As String) As Integer
         Try
-            Dim FileInfo1 As System.IO.FileInfo = My.Computer.FileSystem.GetFileInfo(FileName)
-            Return FileInfo1.Length
+            Return My.Computer.FileSystem.GetFileInfo(FileName).Length
         Catch ex As Exception
             Return 0
         End Try
