@@ -25,8 +25,7 @@ Partial Public Class Form1
             ' the system proxy settings.
             myHttpWebRequest.Proxy = Nothing
             myHttpWebResponse = CType(myHttpWebRequest.GetResponse(), HttpWebResponse)
-            Dim length As Long = myHttpWebResponse.ContentLength
-            ContentLength = CInt(length)
+            ContentLength = CInt(myHttpWebResponse.ContentLength)
             ' Progress is reset to zero of the expected total before any data arrives; Invoke runs
             ' DownProg on the form's thread.
             Invoke(dm, 0, ContentLength)
@@ -34,19 +33,19 @@ Partial Public Class Form1
             MyFileStream = New IO.MemoryStream()
             Using MyFileStream
                 Dim myStream As IO.Stream = myHttpWebResponse.GetResponseStream
-                Dim DownLenght As Long = 0
+                Dim DownLength As Long = 0
                 Dim DownByte As Byte()
                 DownByte = New [Byte](1023) {}
                 Dim DownCount As Integer = myStream.Read(DownByte, 0, DownByte.Length)
                 ' Read returns 0 only at the end of the response, so the loop copies the body in
                 ' chunks of at most 1024 bytes.
                 While DownCount > 0
-                    DownLenght = DownCount + DownLenght
+                    DownLength = DownCount + DownLength
                     System.Windows.Forms.Application.DoEvents()
                     MyFileStream.Write(DownByte, 0, DownCount)
                     ' Reports the running total against the header length, e.g. after three full
                     ' reads of a 5000-byte body this sends 3072 of 5000.
-                    Invoke(dm, CInt(DownLenght), ContentLength)
+                    Invoke(dm, CInt(DownLength), ContentLength)
                     DownCount = myStream.Read(DownByte, 0, DownByte.Length)
                 End While
                 ' ToArray returns only the bytes written, not the stream's spare capacity.
@@ -59,32 +58,30 @@ Partial Public Class Form1
             End Using
             myHttpWebResponse.Close()
         Catch ex As System.Exception
-            Dim BinaryData As Byte()
-            BinaryData = Nothing
             If myHttpWebResponse IsNot Nothing Then myHttpWebResponse.Close()
-            MsgBox(ex.Message, 0, "数据获取失败!")
+            MsgBox(ex.Message, MsgBoxStyle.OkOnly, "数据获取失败!")
             Invoke(dc, New Byte() {0}, FileName, 1)
         End Try
     End Sub
     Private Sub DomainMin_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DomainMin.KeyPress
-        ' Only digits and backspace (character 8) are accepted; every other key is swallowed.
-        If Not e.KeyChar = Microsoft.VisualBasic.ChrW(8) And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
+        ' Only digits and backspace are accepted; every other key is swallowed.
+        If Not e.KeyChar = ControlChars.Back And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
     End Sub
 
     Private Sub DomainMax_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles DomainMax.KeyPress
-        If Not e.KeyChar = Microsoft.VisualBasic.ChrW(8) And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
+        If Not e.KeyChar = ControlChars.Back And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
     End Sub
 
     Private Sub ThreadCount_SEO_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ThreadCount_SEO.KeyPress
-        If Not e.KeyChar = Microsoft.VisualBasic.ChrW(8) And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
+        If Not e.KeyChar = ControlChars.Back And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
     End Sub
 
     Private Sub ThreadCount_Cha_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs)
-        If Not e.KeyChar = Microsoft.VisualBasic.ChrW(8) And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
+        If Not e.KeyChar = ControlChars.Back And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
     End Sub
 
     Private Sub MakeCount_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MakeCount.KeyPress
-        If Not e.KeyChar = Microsoft.VisualBasic.ChrW(8) And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
+        If Not e.KeyChar = ControlChars.Back And Not Char.IsNumber(e.KeyChar) Then e.Handled = True
     End Sub
 
     Private Sub ListView1_ColumnClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnClickEventArgs) Handles ListView1.ColumnClick
@@ -358,7 +355,7 @@ Partial Public Class Form1
         Dialog1.ShowDialog()
     End Sub
 
-    Private Sub Label8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label_MoreSuffix.Click
+    Private Sub Label_MoreSuffix_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label_MoreSuffix.Click
         Dialog_Suffix.ShowDialog()
         Dialog_Suffix.Close()
         ' The suffix list is reloaded after the modal dialog returns so that changes made in it
