@@ -22,7 +22,6 @@ Public Class Config_Cls
 
     Public Sub loadConfig(ByVal filename As String)
         Me.xmlFilename = filename
-        Me.RulesXML = Nothing
         Me.RulesXML = New HtmlAgilityPack.HtmlDocument
         Me.RulesXML.Load(Me.xmlFilename)
         ' Must follow Load, because every lookup by id depends on it.

@@ -48,14 +48,11 @@ Public Class Dialog_Query
             Exit Sub
         End If
 
-        Dim FirstCheck As New CheckBox
         Dim i As Int32 = 0
         Dim NodeCheck As New CheckBox
         Dim check_font As New Font("微软雅黑", 10)
 
         For Each Node As HtmlAgilityPack.HtmlNode In Func.QueryXML.RulesXML.DocumentNode.SelectNodes("/query/*")
-            Dim ID As String = Node.GetAttributeValue("id", "")
-            NodeCheck = Nothing
             NodeCheck = New CheckBox
             NodeCheck.Text = Node.GetAttributeValue("name", "")
             NodeCheck.Name = Node.GetAttributeValue("id", "")
@@ -65,7 +62,7 @@ Public Class Dialog_Query
             ' i grows twice per category, so categories sit 40 pixels apart (third category: 10 +
             ' 4 * 20 = 90). Sub-fields share the category's row.
             NodeCheck.Top = 10 + i * 20
-            ' Checked is set before the handler is attached at 221, so loading the saved state
+            ' Checked is set before the handler is attached, so loading the saved state
             ' does not write back to the file.
             NodeCheck.Checked = Node.GetAttributeValue("show", "") = "1"
             NodeCheck.ForeColor = Drawing.Color.Blue
@@ -83,13 +80,10 @@ Public Class Dialog_Query
 
 
             Dim CheckTop As Int32 = NodeCheck.Top
-            Dim PointTop As Int32 = i
             Dim CheckLeft As Int32 = NodeCheck.Width
 
             If Func.QueryXML.RulesXML.DocumentNode.SelectNodes("//*[@id='" & Node.GetAttributeValue("id", "") & "']/info") IsNot Nothing Then
                 For Each Node2 As HtmlAgilityPack.HtmlNode In Func.QueryXML.RulesXML.DocumentNode.SelectNodes("//*[@id='" & Node.GetAttributeValue("id", "") & "']/info")
-                    Dim ID2 As String = Node2.GetAttributeValue("id", "")
-                    NodeCheck = Nothing
                     NodeCheck = New CheckBox
                     NodeCheck.Text = Node2.GetAttributeValue("name", "")
                     NodeCheck.Name = Node2.GetAttributeValue("id", "")
@@ -101,7 +95,7 @@ Public Class Dialog_Query
                     NodeCheck.Top = CheckTop + 5
                     NodeCheck.Enabled = Enable
                     NodeCheck.ContextMenuStrip = ContextMenuStrip1
-                    ' This is set before the handler is attached at 250, so loading does not
+                    ' This is set before the handler is attached, so loading does not
                     ' trigger a save.
                     NodeCheck.Checked = Node2.GetAttributeValue("show", "") = "1"
                     CheckLeft = NodeCheck.Left + NodeCheck.Width

@@ -61,7 +61,7 @@ Public Class Dialog_QueryEdit
             GroupBox2.Enabled = False '结果匹配禁止编辑
         End If
         '隐藏重试次数
-        TextBox_retrycount.Visible = IIf(node.Name = "sys", True, False)
+        TextBox_retrycount.Visible = (node.Name = "sys")
         Label20.Visible = TextBox_retrycount.Visible
     End Sub
 

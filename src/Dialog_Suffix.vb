@@ -41,7 +41,6 @@ Public Class Dialog_Suffix
         Dim TSuffix As CheckBox = New CheckBox()
 
         For Each xn As HtmlAgilityPack.HtmlNode In Func.ConfigXML.RulesXML.DocumentNode.SelectNodes("/config/domain")
-            TSuffix = Nothing
             TSuffix = New CheckBox()
             TSuffix.Left = DistanceLeft
             TSuffix.Text = xn.GetAttributeValue("suffix", "")

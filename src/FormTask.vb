@@ -17,7 +17,7 @@ Public Class FormTask
         Dim qTask As HtmlNodeCollection = ConfigXML.Task()
 
         If Not qTask Is Nothing Then
-            For Each t As HtmlNode In ConfigXML.Task()
+            For Each t As HtmlNode In qTask
 
                 TaskParm(0) = t.GetAttributeValue("name", "")
                 ' A zero interval or duration means run once, including interval -1 with duration
@@ -82,7 +82,7 @@ Public Class FormTask
 
     Private Sub 新建任务ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 新建任务ToolStripMenuItem.Click
         ' An empty id makes the dialog create a task. Edit passes the selected id instead.
-        g_Cur_TaskID = ""
+        G_Cur_TaskID = ""
         DomainReg.ShowDialog()
     End Sub
 
@@ -92,17 +92,17 @@ Public Class FormTask
 
     Private Sub 编辑ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 编辑ToolStripMenuItem.Click
         If TaskList.SelectedItems.Count > 0 Then
-            g_Cur_TaskID = TaskList.SelectedItems(0).Name
+            G_Cur_TaskID = TaskList.SelectedItems(0).Name
             DomainReg.ShowDialog()
         End If
     End Sub
 
     Private Sub 删除任务ToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles 删除任务ToolStripMenuItem.Click
         If TaskList.SelectedItems.Count > 0 Then
-            g_Cur_TaskID = TaskList.SelectedItems(0).Name
+            G_Cur_TaskID = TaskList.SelectedItems(0).Name
             ' SubItems(1) is the task name, because subitem 0 holds the row number.
             If MsgBox("确定删除计划任务 [" + TaskList.SelectedItems(0).SubItems(1).Text + "] ？", MsgBoxStyle.YesNo) = vbYes Then
-                ConfigXML.GetNode(g_Cur_TaskID).Remove()
+                ConfigXML.GetNode(G_Cur_TaskID).Remove()
                 ConfigXML.Save()
                 loadData()
             End If
@@ -136,9 +136,9 @@ Public Class FormTask
             t = ConfigXML.Task(strTaskID)
             ' Any start value other than 1 switches the task to 1.
             If t.GetAttributeValue("start", 0) = 1 Then
-                t.SetAttributeValue("start", CStr(0))
+                t.SetAttributeValue("start", "0")
             Else
-                t.SetAttributeValue("start", CStr(1))
+                t.SetAttributeValue("start", "1")
             End If
             ConfigXML.Save()
             ' The list is reloaded so the next-run column shows the new state.
