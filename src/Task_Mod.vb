@@ -47,7 +47,7 @@ Module Task_Mod
                         ' A start date or time that does not parse leaves the task unrun instead of
                         ' ending this thread.
                         Try
-                            nextTime = Task_GetNextRunTime(node.GetAttributeValue("id", "").ToString(), isrun)
+                            nextTime = Task_GetNextRunTime(node.GetAttributeValue("id", ""), isrun)
                         Catch ex As Exception
                         End Try
                         ' Only register tasks have a worker to clear the running mark again.
@@ -58,11 +58,9 @@ Module Task_Mod
                             node.SetAttributeValue("result", "正在运行")
                             node.SetAttributeValue("lasttime", DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss"))
                             ConfigXML.Save()
-                            If node.GetAttributeValue("type", "") = "register" Then
-                                Dim WaitTask_Thread = New Threading.Thread(AddressOf Task_DomainReg)
-                                WaitTask_Thread.IsBackground = True
-                                WaitTask_Thread.Start(node.GetAttributeValue("id", "").ToString())
-                            End If
+                            Dim WaitTask_Thread = New Threading.Thread(AddressOf Task_DomainReg)
+                            WaitTask_Thread.IsBackground = True
+                            WaitTask_Thread.Start(node.GetAttributeValue("id", ""))
                         End If
                     End If
                 Next
@@ -111,9 +109,8 @@ Module Task_Mod
         Dim cookie As String = node.GetAttributeValue("cookie", "") & ""
         Dim posturl As String = node.GetAttributeValue("url", "")
         Dim postdata As String = node.GetAttributeValue("post", "") & ""
-        Dim imgpath As String = node.GetAttributeValue("domains", "")
+        Dim domains As String = node.GetAttributeValue("domains", "")
         Dim methodtype As String
-        postdata = node.GetAttributeValue("post", "") & ""
         If postdata <> "" Then
             methodtype = "post"
         Else
@@ -125,16 +122,16 @@ Module Task_Mod
         ' is sent as one request. Otherwise it is split per line.
         If Not postdata.Contains("{domain}") And Not posturl.Contains("{0}") And Not posturl.Contains("{domain}") Then
             ReDim arr(0)
-            arr.SetValue(imgpath, 0)
+            arr.SetValue(domains, 0)
         Else
             ' Lines split on LF, which both CRLF and LF text end with. A leftover CR is removed by
             ' the whitespace strip below.
-            arr = Trim(imgpath).Split(vbLf)
+            arr = Trim(domains).Split(vbLf)
         End If
-        For Each domains As String In arr
+        For Each line As String In arr
             ' All whitespace is removed, including inner spaces. A blank line gives an empty
             ' domain, which is still requested.
-            domain = System.Text.RegularExpressions.Regex.Replace(domains, "\s+", "")
+            domain = System.Text.RegularExpressions.Regex.Replace(line, "\s+", "")
             ' The ignore list is held in memory only, so an ignored domain is skipped on every
             ' later run until the program restarts.
             If Task_IgnoreList.ContainsKey(TaskID & "_" & domain) Then
@@ -244,8 +241,8 @@ tiao:
         Else
             dt_end_dt = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_start)
         End If
-        Dim dt_interval_sendmailtime As DateTime
-        Dim dt_end_sendmailtime As DateTime
+        Dim dt_window_start As DateTime
+        Dim dt_window_end As DateTime
         ' Before the start moment the task is never due.
         If DateAndTime.DateDiff(DateInterval.Second, dt_start, Now) < 0 Then
             Return dt_start.ToString("yyyy-MM-dd HH:mm:ss")
@@ -262,8 +259,8 @@ tiao:
         End If
         If dt_interval = 0 Or dt_duration = 0 Then
             If IsDate(node.GetAttributeValue("lasttime", "")) Then
-                dt_interval_sendmailtime = DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
-                dt_end_sendmailtime = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_interval_sendmailtime)
+                dt_window_start = DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
+                dt_window_end = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_window_start)
                 Dim lasttime As DateTime = node.GetAttributeValue("lasttime", "")
                 If dt_startunit = "单次" Then
                     If DateAndTime.DateDiff(DateInterval.Second, dt_start, lasttime) >= 0 Then
@@ -276,10 +273,10 @@ tiao:
                 If dt_startunit = "每天" Then
                     ' Run once a day: done when lasttime is at or after today's start, waiting
                     ' until today's start time otherwise.
-                    If DateAndTime.DateDiff(DateInterval.Second, dt_interval_sendmailtime, lasttime) >= 0 Then
+                    If DateAndTime.DateDiff(DateInterval.Second, dt_window_start, lasttime) >= 0 Then
                         Return CDate(DateAndTime.DateAdd(Task_DateInterval.Item(dt_startunit), 1, Now)).ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
-                    ElseIf DateAndTime.DateDiff(DateInterval.Second, dt_interval_sendmailtime, Now) < 0 Then
-                        Return dt_interval_sendmailtime.ToString("yyyy-MM-dd HH:mm:ss")
+                    ElseIf DateAndTime.DateDiff(DateInterval.Second, dt_window_start, Now) < 0 Then
+                        Return dt_window_start.ToString("yyyy-MM-dd HH:mm:ss")
                     Else
                         IsRun = True
                         Return DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
@@ -302,43 +299,42 @@ tiao:
                 IsRun = True
                 Return DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
             End If
-            dt_interval_sendmailtime = DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
+            dt_window_start = DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
 
-            Dim dt_end_sendmailtime2 As DateTime
-            dt_end_sendmailtime2 = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_interval_sendmailtime)
+            dt_window_end = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_window_start)
 
-            If DateAndTime.DateDiff("s", dt_interval_sendmailtime, Now) >= 0 And DateAndTime.DateDiff("s", dt_end_sendmailtime2, Now) <= 0 Then
+            If DateAndTime.DateDiff(DateInterval.Second, dt_window_start, Now) >= 0 And DateAndTime.DateDiff(DateInterval.Second, dt_window_end, Now) <= 0 Then
                 IsRun = True
                 Return DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
             Else
                 Return DateAndTime.DateAdd(DateInterval.Day, 1, Now).ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
             End If
         End If
-        Dim dt_lastsendtime As DateTime = node.GetAttributeValue("lasttime", "")
+        Dim dt_lasttime As DateTime = node.GetAttributeValue("lasttime", "")
         If dt_startunit = "单次" Then
             IsRun = True
             Return DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
         End If
         ' Later runs anchor the window to lasttime's date, so a window that runs past midnight
         ' goes on; once that window has ended, today's window is the one that counts.
-        dt_interval_sendmailtime = dt_lastsendtime.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
-        dt_end_sendmailtime = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_interval_sendmailtime)
-        If DateAndTime.DateDiff("s", dt_end_sendmailtime, Now) > 0 Then
-            dt_interval_sendmailtime = DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
-            dt_end_sendmailtime = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_interval_sendmailtime)
+        dt_window_start = dt_lasttime.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
+        dt_window_end = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_window_start)
+        If DateAndTime.DateDiff(DateInterval.Second, dt_window_end, Now) > 0 Then
+            dt_window_start = DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
+            dt_window_end = DateAndTime.DateAdd(Task_DateInterval.Item(node.GetAttributeValue("durationunit", "")), node.GetAttributeValue("duration", 0), dt_window_start)
         End If
-        If DateAndTime.DateDiff("s", dt_interval_sendmailtime, Now) < 0 Then
+        If DateAndTime.DateDiff(DateInterval.Second, dt_window_start, Now) < 0 Then
             Return DateTime.Now.ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
         End If
-        If DateAndTime.DateDiff("s", dt_end_sendmailtime, Now) > 0 Then
+        If DateAndTime.DateDiff(DateInterval.Second, dt_window_end, Now) > 0 Then
             Return DateAndTime.DateAdd(DateInterval.Day, 1, Now).ToString("yyyy-MM-dd") & " " & node.GetAttributeValue("starttime", "")
         End If
 
         ' The next run is lasttime plus the interval. For example, with lasttime 09:00, interval
         ' 30 分 and the window ending 11:00, the task is due at 09:30 or later. If that time falls
         ' at or past the window end, it moves to the next day's starttime.
-        Dim realnext_dt As DateTime = DateAndTime.DateAdd(Task_DateInterval.Item(dt_intervalunit), dt_interval, dt_lastsendtime)
-        If DateAndTime.DateDiff(DateInterval.Second, dt_end_sendmailtime, realnext_dt) < 0 Then
+        Dim realnext_dt As DateTime = DateAndTime.DateAdd(Task_DateInterval.Item(dt_intervalunit), dt_interval, dt_lasttime)
+        If DateAndTime.DateDiff(DateInterval.Second, dt_window_end, realnext_dt) < 0 Then
             If DateAndTime.DateDiff(DateInterval.Second, realnext_dt, Now) > 0 Then
                 IsRun = True
                 Return DateTime.Now.ToString("yyyy-MM-dd HH:mm:ss")
