@@ -22,8 +22,7 @@ Namespace OutFunction
         '域名注册详细信息查询 , 返回字符串
         Public Function RegisterInfo(ByVal domain As String) As String
             Dim TServer As String = getWhoIsServer(domain)
-            Dim TReString As String = "查询失败:分析错误"
-            TReString = TcpWhoIs(domain, TServer)
+            Dim TReString As String = TcpWhoIs(domain, TServer)
             Try
                 If (TReString.Contains(getWhoIsServerNotFoundString(TServer))) Then
                     TReString = "未注册"
@@ -39,15 +38,14 @@ Namespace OutFunction
         End Function
         '域名 Whois 查询
         Private Function WhoIs(ByVal domain As String, ByVal server As String) As String
-            Dim Tstring As String = "查询失败:分析错误"
-            Tstring = TcpWhoIs(domain, server)
-            Dim Temp_Str As String = ""
+            Dim Tstring As String = TcpWhoIs(domain, server)
+            Dim FirstReply As String = ""
             Try
                 If (Tstring.Contains(getWhoIsServerNotFoundString(server))) Then
                     Tstring = "未注册"
                 Else
                     If (Tstring.Contains("Whois Server:")) Then
-                        Temp_Str = Tstring
+                        FirstReply = Tstring
                         ' A reply naming another whois server is followed. The name runs up to the
                         ' first "<br/>" plus CrLf, the separator TcpWhoIs adds to every line.
                         Tstring = Tstring.Substring(Tstring.IndexOf("Whois Server:"))
@@ -58,9 +56,9 @@ Namespace OutFunction
             Catch ex As Exception
                 Tstring = "查询失败:查询发送错误"
             End Try
-            ' Temp_Str is empty unless a referral was followed, in which case the first reply is
+            ' FirstReply is empty unless a referral was followed, in which case the first reply is
             ' put before the second.
-            Tstring = Temp_Str + Tstring
+            Tstring = FirstReply + Tstring
             Return Tstring
         End Function
         '通过 TcpClient 将字符串发送到 whois 服务器，得到的返回也是字符串。
@@ -79,17 +77,18 @@ Namespace OutFunction
             End Try
             Try
                 domain += vbCrLf
-                Dim Send As Byte() = Encoding.ASCII.GetBytes(domain.ToCharArray())
+                Dim Send As Byte() = Encoding.ASCII.GetBytes(domain)
 
                 Dim NetStream As Stream = tcp.GetStream()
                 ' ASCII gives one byte per character, so the string length equals the byte count.
                 NetStream.Write(Send, 0, domain.Length)
                 Dim srStream As StreamReader = New StreamReader(NetStream, Encoding.UTF8)
                 Dim sb As StringBuilder = New StringBuilder()
-                Dim line As String = Nothing
-                While InlineAssignHelper(line, srStream.ReadLine()) IsNot Nothing
+                Dim line As String = srStream.ReadLine()
+                While line IsNot Nothing
                     ' WhoIs relies on this exact separator to cut out the referral server name.
-                    sb.Append(line + Convert.ToString("<br/>" & vbCrLf))
+                    sb.Append(line & "<br/>" & vbCrLf)
+                    line = srStream.ReadLine()
                 End While
                 content = sb.ToString()
             Catch ex As Exception
@@ -120,10 +119,6 @@ Namespace OutFunction
             Dim Tstring As String = Whois_NotFoundStringList(server)
             ' Falls back to "No match" when the server has no configured text.
             Return If((Tstring <> ""), Tstring, "No match")
-        End Function
-        Private Shared Function InlineAssignHelper(Of T)(ByRef target As T, ByVal value As T) As T
-            target = value
-            Return value
         End Function
     End Class
 End Namespace
