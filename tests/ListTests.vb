@@ -1,4 +1,4 @@
-''' <summary>获取、过滤、导入与生成域名（J2 至 J6）</summary>
+''' <summary>获取、过滤、导入与生成域名</summary>
 Public Class ListTests
 
     Private Shared Function Feed(ParamArray names As String()) As String()

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports 域名查询
 
-''' <summary>列表菜单与设置（J8 至 J13，J15，J16）</summary>
+''' <summary>列表菜单与设置</summary>
 Public Class MenuTests
 
     ''' <summary>列表里放三行：域名、位数，再加一列给定的文字</summary>

@@ -1,7 +1,7 @@
 Imports System.Drawing
 Imports System.Text.RegularExpressions
 
-''' <summary>域名查询（J7）：whois 与 HTTP 组、缓存、复查与停止</summary>
+''' <summary>域名查询：whois 与 HTTP 组、缓存、复查与停止</summary>
 Public Class QueryTests
 
     Private Shared Sub Load(ParamArray names As String())

@@ -1,6 +1,6 @@
 Imports 域名查询
 
-''' <summary>域名抢注计划任务（J14）</summary>
+''' <summary>域名抢注计划任务</summary>
 Public Class TaskTests
 
     Private Shared Function NewTask(ByVal attrs As Dictionary(Of String, String)) As String
